@@ -10,7 +10,7 @@ namespace AxOWC10
 	[ DesignTimeVisible(true),
 		 ToolboxItem(true),
 	   System.Windows.Forms.AxHost.ClsidAttribute("{0002e546-0000-0000-c000-000000000046}")]
-    public class AxChartSpace : System.Windows.Forms.AxHost
+    public class AxChartSpace : AxHost
 	{
     /// <summary>
     /// The OCX which we are wrapping
@@ -25,7 +25,7 @@ namespace AxOWC10
     /// <summary>
     /// This is the handle to the live event connection. DetachSink uses it to disconnect.
     /// </summary>
-    private System.Windows.Forms.AxHost.ConnectionPointCookie cookie;
+    private AxHost.ConnectionPointCookie cookie;
 
     /// <summary>
     /// The string passed to the base is the class id of the chart control AxHost creates. It has to
@@ -1741,7 +1741,7 @@ namespace AxOWC10
 				eventMulticaster = new AxChartSpaceEventMulticaster(this);
 				// The connection is made to the IChartEvents interface in particular. The
 				// multicaster has to implement that interface, or no chart events arrive here.
-				cookie = new System.Windows.Forms.AxHost.ConnectionPointCookie(ocx, eventMulticaster, typeof(OWC10.IChartEvents));
+				cookie = new AxHost.ConnectionPointCookie(ocx, eventMulticaster, typeof(OWC10.IChartEvents));
 			} 
 			catch( Exception ) 
 			{

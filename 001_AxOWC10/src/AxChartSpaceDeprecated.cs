@@ -24,7 +24,7 @@ namespace AxOWC10
         /// <summary>
         /// Set only when CreateSink succeeds. DetachSink relies on it to end the event connection.
         /// </summary>
-        private System.Windows.Forms.AxHost.ConnectionPointCookie cookie;
+        private AxHost.ConnectionPointCookie cookie;
         /// <summary>
         /// Holds a DataSource assigned before the control was ready, so it can be applied in
         /// OnInPlaceActive.
@@ -1565,7 +1565,7 @@ namespace AxOWC10
                 // The cookie is kept so DetachSink can disconnect the same connection. If either
                 // step throws, the exception is swallowed, cookie stays unset and no chart events
                 // are relayed.
-                cookie = new System.Windows.Forms.AxHost.ConnectionPointCookie(ocx, eventMulticaster, typeof(OWC10.IChartEvents));
+                cookie = new AxHost.ConnectionPointCookie(ocx, eventMulticaster, typeof(OWC10.IChartEvents));
             }
             catch
             {

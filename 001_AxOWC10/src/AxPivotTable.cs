@@ -14,7 +14,7 @@ namespace AxOWC10
 	[AxHost.ClsidAttribute("{0002e542-0000-0000-c000-000000000046}")]
 	[DesignTimeVisible(true)]
 	[ToolboxItem(true)]
-	public class AxPivotTable : System.Windows.Forms.AxHost
+	public class AxPivotTable : AxHost
 	{
 		/// <summary>
 		/// Typed interface to the hosted control. It stays null until AttachInterfaces runs, and it

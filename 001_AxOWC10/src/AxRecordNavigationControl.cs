@@ -13,7 +13,7 @@ namespace AxOWC10
 	/// </summary>
 	[System.Windows.Forms.AxHost.ClsidAttribute("{0002e554-0000-0000-c000-000000000046}")]
 	[System.ComponentModel.DesignTimeVisibleAttribute(true)]
-	public class AxRecordNavigationControl : System.Windows.Forms.AxHost
+	public class AxRecordNavigationControl : AxHost
 	{
 		/// <summary>
 		/// Typed interface to the hosted control. It stays null until AttachInterfaces succeeds,

@@ -36,7 +36,7 @@ namespace AxOWC10
 		/// <summary>
 		/// Set only when CreateSink connects successfully. DetachSink uses it to disconnect.
 		/// </summary>
-		private System.Windows.Forms.AxHost.ConnectionPointCookie cookie;
+		private AxHost.ConnectionPointCookie cookie;
 		/// <summary>
 		/// Cached DataSource, kept so it can be applied once the control is ready.
 		/// </summary>

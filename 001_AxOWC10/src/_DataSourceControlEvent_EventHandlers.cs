@@ -1,0 +1,27 @@
+namespace AxOWC10
+{
+	// One handler type per data source control event, each taking the wrapper as sender and the
+	// event data class beside it.
+	public delegate void _DataSourceControlEvent_FocusEventHandler(object sender, _DataSourceControlEvent_FocusEvent e);
+	public delegate void _DataSourceControlEvent_UndoEventHandler(object sender, _DataSourceControlEvent_UndoEvent e);
+	public delegate void _DataSourceControlEvent_RecordExitEventHandler(object sender, _DataSourceControlEvent_RecordExitEvent e);
+	public delegate void _DataSourceControlEvent_DirtyEventHandler(object sender, _DataSourceControlEvent_DirtyEvent e);
+	public delegate void _DataSourceControlEvent_BeforeUpdateEventHandler(object sender, _DataSourceControlEvent_BeforeUpdateEvent e);
+	public delegate void _DataSourceControlEvent_BeforeOverwriteEventHandler(object sender, _DataSourceControlEvent_BeforeOverwriteEvent e);
+	public delegate void _DataSourceControlEvent_BeforeInsertEventHandler(object sender, _DataSourceControlEvent_BeforeInsertEvent e);
+	public delegate void _DataSourceControlEvent_BeforeDeleteEventHandler(object sender, _DataSourceControlEvent_BeforeDeleteEvent e);
+	public delegate void _DataSourceControlEvent_AfterUpdateEventHandler(object sender, _DataSourceControlEvent_AfterUpdateEvent e);
+	public delegate void _DataSourceControlEvent_AfterInsertEventHandler(object sender, _DataSourceControlEvent_AfterInsertEvent e);
+	public delegate void _DataSourceControlEvent_AfterDeleteEventHandler(object sender, _DataSourceControlEvent_AfterDeleteEvent e);
+	public delegate void _DataSourceControlEvent_RecordsetSaveProgressEventHandler(object sender, _DataSourceControlEvent_RecordsetSaveProgressEvent e);
+	public delegate void _DataSourceControlEvent_BeforeInitialBindEventHandler(object sender, _DataSourceControlEvent_BeforeInitialBindEvent e);
+	public delegate void _DataSourceControlEvent_DataPageCompleteEventHandler(object sender, _DataSourceControlEvent_DataPageCompleteEvent e);
+	public delegate void _DataSourceControlEvent_DataErrorEventHandler(object sender, _DataSourceControlEvent_DataErrorEvent e);
+	public delegate void _DataSourceControlEvent_BeforeLastPageEventHandler(object sender, _DataSourceControlEvent_BeforeLastPageEvent e);
+	public delegate void _DataSourceControlEvent_BeforeNextPageEventHandler(object sender, _DataSourceControlEvent_BeforeNextPageEvent e);
+	public delegate void _DataSourceControlEvent_BeforePreviousPageEventHandler(object sender, _DataSourceControlEvent_BeforePreviousPageEvent e);
+	public delegate void _DataSourceControlEvent_BeforeFirstPageEventHandler(object sender, _DataSourceControlEvent_BeforeFirstPageEvent e);
+	public delegate void _DataSourceControlEvent_BeforeCollapseEventHandler(object sender, _DataSourceControlEvent_BeforeCollapseEvent e);
+	public delegate void _DataSourceControlEvent_BeforeExpandEventHandler(object sender, _DataSourceControlEvent_BeforeExpandEvent e);
+	public delegate void _DataSourceControlEvent_CurrentEventHandler(object sender, _DataSourceControlEvent_CurrentEvent e);
+}

@@ -1,0 +1,257 @@
+using System;
+using System.ComponentModel;
+using System.Drawing;
+using System.Linq;
+using System.Reflection;
+using System.Windows.Forms;
+using AxOWC10;
+using OWC10;
+using Xunit;
+
+namespace AxOWC10.Tests
+{
+	public class ControlWrapperTests
+	{
+		/// <summary>Puts a wrapper on a shown form, created the way designer code does.</summary>
+		private static Form Host(Control wrapper)
+		{
+			Form form = new Form { ClientSize = new Size(400, 300) };
+			((ISupportInitialize)wrapper).BeginInit();
+			wrapper.Dock = DockStyle.Fill;
+			form.Controls.Add(wrapper);
+			((ISupportInitialize)wrapper).EndInit();
+			form.Show();
+			Application.DoEvents();
+			return form;
+		}
+
+		/// <summary>Sends a mouse press and release through the control's Windows Forms events.</summary>
+		private static void Click(Control control, MouseButtons button, int x, int y)
+		{
+			MouseEventArgs e = new MouseEventArgs(button, 1, x, y, 0);
+			typeof(Control).GetMethod("OnMouseDown", BindingFlags.NonPublic | BindingFlags.Instance).Invoke(control, new object[] { e });
+			typeof(Control).GetMethod("OnMouseUp", BindingFlags.NonPublic | BindingFlags.Instance).Invoke(control, new object[] { e });
+		}
+
+		private static ChChart AddTimeSeries(ChCharts charts, string color, params double[] values)
+		{
+			ChChart chart = charts.Add();
+			ChSeries series = chart.SeriesCollection.Add();
+			series.Type = ChartChartTypeEnum.chChartTypeScatterLine;
+			series.SetData(ChartDimensionsEnum.chDimXValues, -1, values.Select((v, i) => (object)new DateTime(2005, 1, 1).AddDays(i)).ToArray());
+			series.SetData(ChartDimensionsEnum.chDimYValues, -1, values.Cast<object>().ToArray());
+			series.Line.Color = color;
+			return chart;
+		}
+
+		private static PointF Pixel(ChPoint point)
+		{
+			ChSeries series = point.Parent;
+			return series.Pixel(series.Plot(series.Parent.Axes[1].Type)[point.Index]).Value;
+		}
+
+		// Job 20: a chart space on a form draws what is added through the wrapper; a right click
+		// asks for the menu, shows it, and the chosen entry comes back as CommandExecute.
+		[Theory]
+		[InlineData(typeof(AxChartSpace))]
+		[InlineData(typeof(AxChartSpaceDeprecated))]
+		public void ChartSpaceDrawsItsSeriesAndRunsTheChosenMenuCommand(Type wrapperType)
+		{
+			dynamic chartSpace = Activator.CreateInstance(wrapperType);
+			using (Form form = Host(chartSpace))
+			{
+				ChChart chart = AddTimeSeries(chartSpace.Charts, "Red", 1.0, 5.0, 3.0, 4.0);
+				chart.HasLegend = true;
+				chartSpace.Refresh();
+				using (Bitmap shot = new Bitmap(400, 300))
+				{
+					((Control)chartSpace).DrawToBitmap(shot, new Rectangle(0, 0, 400, 300));
+					PointF middle = Pixel(chart.SeriesCollection[0].Points[1]);
+					Assert.Equal(Color.Red.ToArgb(), shot.GetPixel((int)middle.X, (int)middle.Y).ToArgb());
+				}
+
+				object clicked = null;
+				object command = null;
+				chartSpace.BeforeContextMenu += new IChartEvents_BeforeContextMenuEventHandler((sender, e) =>
+				{
+					clicked = chartSpace.RangeFromPoint(e.x, e.y);
+					e.menu.Value = new object[] { new object[] { "&Log", "Log" }, new object[] { "&Export", new object[] { new object[] { "To &Excel", "Output_Excel" } } } };
+				});
+				chartSpace.CommandExecute += new IChartEvents_CommandExecuteEventHandler((sender, e) => command = e.command);
+				PointF p = Pixel(chart.SeriesCollection[0].Points[2]);
+				Click(chartSpace, MouseButtons.Right, (int)p.X, (int)p.Y);
+
+				Assert.Equal("ChPoint", clicked.GetType().Name);
+				ContextMenuStrip menu = ((OcxControl)chartSpace.GetOcx()).Menu;
+				Assert.True(menu.Visible);
+				ToolStripMenuItem export = (ToolStripMenuItem)menu.Items[1];
+				export.DropDownItems[0].PerformClick();
+				Assert.Equal("Output_Excel", command);
+			}
+		}
+
+		// Job 21: the pivot table, spreadsheet, navigation bar and data source control are
+		// created on a form and pass their events on through their wrappers.
+		[Fact]
+		public void OtherControlsPassTheirEventsOn()
+		{
+			AxPivotTable pivot = new AxPivotTable();
+			AxSpreadsheet sheet = new AxSpreadsheet();
+			AxRecordNavigationControl navigation = new AxRecordNavigationControl();
+			AxDataSourceControl source = new AxDataSourceControl();
+			int pivotDowns = 0, sheetLoads = 0, sourceBinds = 0;
+			object button = null;
+			pivot.MouseDownEvent += (sender, e) => pivotDowns += e.button;
+			sheet.LoadCompleted += (sender, e) => sheetLoads++;
+			source.BeforeInitialBind += (sender, e) => Assert.Same(source, sender);
+			source.DataPageComplete += (sender, e) => sourceBinds++;
+			navigation.ButtonClick += (sender, e) => button = e.navButton;
+
+			using (Form pivotForm = Host(pivot))
+			using (Form sheetForm = Host(sheet))
+			using (Form navigationForm = Host(navigation))
+			using (Form sourceForm = Host(source))
+			{
+				Click(pivot, MouseButtons.Left, 10, 10);
+				navigation.ShowFirstButton = false;
+				Click(navigation, MouseButtons.Left, 30, 5);
+
+				Assert.Equal(1, pivotDowns);
+				Assert.Equal(1, sheetLoads);
+				Assert.Equal(1, sourceBinds);
+				Assert.Equal(NavButtonEnum.navbtnMoveNext, button);
+				Assert.False(navigation.IsButtonEnabled(NavButtonEnum.navbtnMoveFirst));
+			}
+		}
+
+		[Fact]
+		public void MembersThrowInvalidActiveXStateUntilTheControlExists()
+		{
+			Assert.ThrowsAny<System.Windows.Forms.AxHost.InvalidActiveXStateException>(() => new AxChartSpace().Charts);
+			Assert.ThrowsAny<System.Windows.Forms.AxHost.InvalidActiveXStateException>(() => new AxPivotTable().Version);
+			Assert.ThrowsAny<System.Windows.Forms.AxHost.InvalidActiveXStateException>(() => new AxRecordNavigationControl().IsButtonEnabled(NavButtonEnum.navbtnHelp));
+		}
+
+		[Fact]
+		public void CreateObjectFindsTheChartSpaceByItsProgId()
+		{
+			object chartSpace = Microsoft.VisualBasic.Interaction.CreateObject("OWC10.ChartSpace.10", "");
+			Assert.IsType<ChChartSpace>(chartSpace);
+		}
+
+		// RangeFromPoint answers with the classes the chart menus test by name.
+		[Fact]
+		public void RangeFromPointNamesTheObjectUnderThePoint()
+		{
+			AxChartSpace chartSpace = new AxChartSpace();
+			using (Form form = Host(chartSpace))
+			{
+				Assert.Equal("ChChartSpace", chartSpace.RangeFromPoint(5, 5).GetType().Name);
+				ChChart chart = AddTimeSeries(chartSpace.Charts, "Blue", 2.0, 8.0);
+				chartSpace.Refresh();
+				PointF point = Pixel(chart.SeriesCollection[0].Points[0]);
+				Rectangle plot = chart.PlotBounds;
+
+				ChPoint hit = (ChPoint)chartSpace.RangeFromPoint((int)point.X, (int)point.Y);
+				Assert.Equal(0, hit.Index);
+				Assert.Equal("ChPlotArea", chartSpace.RangeFromPoint(plot.Left + plot.Width / 2, plot.Top + 3).GetType().Name);
+				ChAxis left = (ChAxis)chartSpace.RangeFromPoint(plot.Left - 10, plot.Top + plot.Height / 2);
+				ChAxis bottom = (ChAxis)chartSpace.RangeFromPoint(plot.Left + plot.Width / 2, plot.Bottom + 10);
+				Assert.Equal(ChartAxisPositionEnum.chAxisPositionLeft, left.Position);
+				Assert.Equal(ChartAxisPositionEnum.chAxisPositionBottom, bottom.Position);
+				Assert.Equal("ChChart", chartSpace.RangeFromPoint(plot.Right + 10, plot.Top + 3).GetType().Name);
+			}
+		}
+
+		// The axes' types and ranges that the chart menus and AddToChart read.
+		[Fact]
+		public void ScalingFollowsTheDataUntilALimitIsSetAndLogRoundsToPowersOfTen()
+		{
+			ChChartSpace chartSpace = new ChChartSpace();
+			ChChart chart = AddTimeSeries(chartSpace.Charts, "Green", 2.0, 30.0, 700.0);
+			ChScaling values = chart.Axes[ChartAxisPositionEnum.chAxisPositionLeft].Scaling;
+			ChAxis dates = chart.Axes[1];
+
+			Assert.Equal(ChartAxisTypeEnum.chValueAxis, chart.Axes[0].Type);
+			Assert.Equal(ChartAxisTypeEnum.chTimescaleAxis, dates.Type);
+			Assert.Equal(new DateTime(2005, 1, 3), DateTime.FromOADate(dates.Scaling.Maximum));
+			Assert.Equal(700.0, values.Maximum);
+			values.Type = ChartScaleTypeEnum.chScaleTypeLogarithmic;
+			Assert.Equal(1.0, values.Minimum);
+			Assert.Equal(1000.0, values.Maximum);
+			values.Minimum = 10.0;
+			chart.SeriesCollection[0].SetData(ChartDimensionsEnum.chDimYValues, -1, new object[] { 0.5, 3.0, 5.0 });
+			Assert.Equal(10.0, values.Minimum);
+			Assert.Equal(10.0, values.Maximum);
+			values.HasAutoMinimum = true;
+			Assert.Equal(0.1, values.Minimum, 12);
+		}
+
+		// Temporal scale on a time axis: the points of each span fold into one by the function.
+		[Fact]
+		public void TimeAxisGroupingFoldsEachSpanByItsFunction()
+		{
+			ChChartSpace chartSpace = new ChChartSpace();
+			double[] daily = Enumerable.Range(0, 45).Select(d => (double)(d % 10)).ToArray();
+			ChChart chart = AddTimeSeries(chartSpace.Charts, "Green", daily);
+			ChAxis dates = chart.Axes[ChartAxisPositionEnum.chAxisPositionBottom];
+			ChScaling values = chart.Axes[ChartAxisPositionEnum.chAxisPositionLeft].Scaling;
+
+			dates.GroupingTotalFunction = ChartGroupingTotalFunctionEnum.chFunctionSum;
+			dates.GroupingUnit = 1;
+			dates.GroupingUnitType = ChartAxisUnitTypeEnum.chAxisUnitMonth;
+			Assert.Equal(daily.Take(31).Sum(), values.Maximum);
+			Assert.Equal(daily.Skip(31).Sum(), values.Minimum);
+			Assert.Equal(new DateTime(2005, 2, 1), DateTime.FromOADate(dates.Scaling.Maximum));
+
+			dates.GroupingTotalFunction = ChartGroupingTotalFunctionEnum.chFunctionCount;
+			dates.GroupingUnitType = ChartAxisUnitTypeEnum.chAxisUnitWeek;
+			Assert.Equal(7.0, values.Maximum);
+			Assert.Equal(new DateTime(2004, 12, 26), DateTime.FromOADate(dates.Scaling.Minimum));
+		}
+
+		// A chart whose series differ is a combo chart; the categories decide the bottom axis.
+		[Fact]
+		public void ChartTypeAndBottomAxisFollowTheSeries()
+		{
+			ChChartSpace chartSpace = new ChChartSpace();
+			ChChart chart = chartSpace.Charts.Add();
+			chart.Type = ChartChartTypeEnum.chChartTypeScatterLine;
+			ChSeries first = chart.SeriesCollection.Add();
+			first.SetData(ChartDimensionsEnum.chDimCategories, -1, "a\tb\tc");
+			first.SetData(ChartDimensionsEnum.chDimValues, -1, new[] { 1, 2, 3 });
+			Assert.Equal(ChartChartTypeEnum.chChartTypeScatterLine, chart.Type);
+			Assert.Equal(ChartAxisTypeEnum.chCategoryAxis, chart.Axes[1].Type);
+			Assert.Equal("b", first.Points[1].GetValue(ChartDimensionsEnum.chDimCategories));
+
+			chart.SeriesCollection.Add().Type = ChartChartTypeEnum.chChartTypeColumnClustered;
+			Assert.Equal(ChartChartTypeEnum.chChartTypeCombo, chart.Type);
+			Assert.Throws<NotSupportedException>(() => first.SetData(ChartDimensionsEnum.chDimValues, 0, "A1:A3"));
+		}
+
+		// A handler can cancel the context menu, and CommandBeforeExecute can cancel a command.
+		[Fact]
+		public void CancelledMenusAndCommandsDoNotRun()
+		{
+			AxChartSpace chartSpace = new AxChartSpace();
+			using (Form form = Host(chartSpace))
+			{
+				bool executed = false;
+				chartSpace.BeforeContextMenu += (sender, e) =>
+				{
+					e.menu.Value = new object[] { new object[] { "&Delete", "Delete" } };
+					e.cancel.Value = e.x > 100;
+				};
+				chartSpace.CommandBeforeExecute += (sender, e) => e.cancel.Value = true;
+				chartSpace.CommandExecute += (sender, e) => executed = true;
+				OcxControl control = (OcxControl)chartSpace.GetOcx();
+
+				Click(chartSpace, MouseButtons.Right, 150, 50);
+				Assert.Null(control.Menu);
+				Click(chartSpace, MouseButtons.Right, 50, 50);
+				control.Menu.Items[0].PerformClick();
+				Assert.False(executed);
+			}
+		}
+	}
+}
