@@ -221,9 +221,9 @@ Public Module GenUtils
         Dim AbbVals As System.Xml.XmlNodeList
 
         sAssemblyPath = System.Reflection.Assembly.GetExecutingAssembly.Location
-        ' Location is a full file path, so the text up to the last backslash is its folder:
-        ' "folder\Tool.dll" gives "folder".
-        lSlash = sAssemblyPath.LastIndexOf("\")
+        ' Location is a full file path, so the text up to the last directory separator is its
+        ' folder: "folder\Tool.dll" gives "folder".
+        lSlash = sAssemblyPath.LastIndexOf(System.IO.Path.DirectorySeparatorChar)
         sFolderPath = sAssemblyPath.Substring(0, lSlash)
 
         Try

@@ -92,6 +92,14 @@ Public Class LANTEROTimeSeries
         Power = 18
         EnergyAreaFlux = 19
         EnergyLineFlux = 20
+        ' Names the extension reads: UNKNOWN is what GetUnitType returns for an undefined unit, and
+        ' each rate below is named by the unit its time integral is shown in (cumulate menu).
+        UNKNOWN = -999
+        METERS = VolumeAreaFlux
+        M3_S = VolumeFlowrate
+        KG_M2 = MassAreaFlux
+        J_M2 = EnergyAreaFlux
+        ACRE_FEET = Volume
     End Enum
 
     ''' <summary>
@@ -353,9 +361,8 @@ Public Class LANTEROTimeSeries
             End If
         End Get
         Set(ByVal value As System.Array)
-            ' The setter keeps the passed array itself, not a copy. A clone and its source
-            ' therefore share one values array until one of them is given a new array, and a
-            ' change to an element through one shows in the other. A non-Double array makes the
+            ' The setter keeps the passed array itself, not a copy, so a change to an element
+            ' through the caller's array shows in this object. A non-Double array makes the
             ' CType throw.
             ReDim dTSValues(value.GetLength(0) - 1)
             dTSValues = CType(value, Double())
@@ -445,7 +452,7 @@ Public Class LANTEROTimeSeries
     ''' </summary>
     Public Sub SetTSValues()
         ' Create a new connection to the Microsoft Access database
-        Dim objAccessOLEDBconnection As New System.Data.OleDb.OleDbConnection
+        Dim objAccessOLEDBconnection As New OleDb.OleDbConnection
 
         ' Set the connection string
         objAccessOLEDBconnection.ConnectionString = _
@@ -458,9 +465,9 @@ Public Class LANTEROTimeSeries
         objAccessOLEDBconnection.Open()
 
         'dimension datarow, dataadapter, and datasets
-        Dim objOLEDBdataadapter As System.Data.OleDb.OleDbDataAdapter
+        Dim objOLEDBdataadapter As OleDb.OleDbDataAdapter
         Dim intColumnCount As Integer
-        Dim objdatarowTSTypeInfo As System.Data.OleDb.OleDbDataAdapter
+        Dim objdatarowTSTypeInfo As OleDb.OleDbDataAdapter
         Dim strSELECT As Object
         Dim objdatasetTSTypeInfo As System.Data.DataSet
         Dim intTSIndex As Integer
@@ -473,7 +480,7 @@ Public Class LANTEROTimeSeries
         " AND FeatureID = " & lFeatureID & " AND (TSDateTime >= #" & _
         dStartDate & "# AND TSDateTime <= #" & dEndDate & "#)" & _
         " ORDER BY TSDateTime"
-        objdatarowTSTypeInfo = New System.Data.OleDb.OleDbDataAdapter(CType(strSELECT, String), objAccessOLEDBconnection)
+        objdatarowTSTypeInfo = New OleDb.OleDbDataAdapter(CType(strSELECT, String), objAccessOLEDBconnection)
 
 
         'No need for parameterized queries (ADO.NET command objects) because
@@ -559,7 +566,7 @@ Public Class LANTEROTimeSeries
                 .TSTypeID = TSTypeID
                 ' Reading TSValues or TSDateTimes here loads them from the database if the source
                 ' has none yet.
-                .TSValues = TSValues
+                .TSValues = TSValues.Clone()
                 .Units = Units
                 .Variable = Variable
                 .DataType = DataType
@@ -710,6 +717,7 @@ Public Class LANTEROTimeSeries
                     End If
                 End While
             Next
+            IncrValues.Add(Values)
 
             'initialize objectValues array and loop variable
             Dim objectValues As Collection
@@ -952,8 +960,8 @@ Public Class LANTEROTimeSeries
         TimeSeriesTableGDBRowBuffer = Nothing
         ' The cursors are released here so their COM references are freed at once rather than at
         ' garbage collection.
-        System.Runtime.InteropServices.Marshal.ReleaseComObject(TSTypeInfo)
-        System.Runtime.InteropServices.Marshal.ReleaseComObject(lastTSValue)
+        If System.Runtime.InteropServices.Marshal.IsComObject(TSTypeInfo) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(TSTypeInfo)
+        If System.Runtime.InteropServices.Marshal.IsComObject(lastTSValue) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(lastTSValue)
         lastTSValue = Nothing
         TSTypeInfo = Nothing
 
@@ -986,7 +994,7 @@ Public Class LANTEROTimeSeries
             pMFFCursor.Flush()
             pMFClass = Nothing
             pMFFBuffer = Nothing
-            System.Runtime.InteropServices.Marshal.ReleaseComObject(pMFFCursor)
+            If System.Runtime.InteropServices.Marshal.IsComObject(pMFFCursor) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(pMFFCursor)
             pMFFCursor = Nothing
         End If
     End Sub
@@ -1677,7 +1685,7 @@ Public Class LANTEROTimeSeries
     Private Sub SetTSTypeInfo()
 
         ' Create a new connection to the Microsoft Access database
-        Dim objAccessOLEDBconnection As New System.Data.OleDb.OleDbConnection
+        Dim objAccessOLEDBconnection As New OleDb.OleDbConnection
 
         ' Set the connection string
         objAccessOLEDBconnection.ConnectionString = _
@@ -1690,16 +1698,16 @@ Public Class LANTEROTimeSeries
         objAccessOLEDBconnection.Open()
 
         'dimension datarow, dataadapter, and datasets
-        Dim objOLEDBdataadapter As System.Data.OleDb.OleDbDataAdapter
+        Dim objOLEDBdataadapter As OleDb.OleDbDataAdapter
         Dim intColumnCount As Integer
-        Dim objdatarowTSTypeInfo As System.Data.OleDb.OleDbDataAdapter
+        Dim objdatarowTSTypeInfo As OleDb.OleDbDataAdapter
         Dim strSELECT As Object
         Dim objdatasetTSTypeInfo As System.Data.DataSet
 
         ' Set the create table command for TSID
         strSELECT = "SELECT * FROM " & _
             sTSTypeTable & " WHERE TSTypeID = " & lTSTypeID
-        objdatarowTSTypeInfo = New System.Data.OleDb.OleDbDataAdapter(CType(strSELECT, String), objAccessOLEDBconnection)
+        objdatarowTSTypeInfo = New OleDb.OleDbDataAdapter(CType(strSELECT, String), objAccessOLEDBconnection)
 
         'set dataset
         objdatasetTSTypeInfo = New System.Data.DataSet
@@ -1765,7 +1773,7 @@ Public Class LANTEROTimeSeries
     End Sub
     Private Sub SetHydroCode()
         ' Create a new connection to the Microsoft Access database
-        Dim objAccessOLEDBconnection As New System.Data.OleDb.OleDbConnection
+        Dim objAccessOLEDBconnection As New OleDb.OleDbConnection
         ' Set the connection string
         objAccessOLEDBconnection.ConnectionString = _
         "Provider=Microsoft.Jet.OLEDB.4.0;" & _
@@ -1775,7 +1783,7 @@ Public Class LANTEROTimeSeries
         'Open the connection
         objAccessOLEDBconnection.Open()
         'dimension datarow, dataadapter, and datasets
-        Dim objdatarowTSType As System.Data.OleDb.OleDbDataAdapter
+        Dim objdatarowTSType As OleDb.OleDbDataAdapter
         Dim strSELECT As Object
         Dim objdatasetTSType As System.Data.DataSet
         ' Set the create table command for TSID
@@ -1783,7 +1791,7 @@ Public Class LANTEROTimeSeries
             sTimeSeriesTable & " WHERE FeatureID = " & lFeatureID
         ' This query runs against sGeoDatabasePath, even when the TimeSeries table was given with
         ' its own path.
-        objdatarowTSType = New System.Data.OleDb.OleDbDataAdapter(CType(strSELECT, String), objAccessOLEDBconnection)
+        objdatarowTSType = New OleDb.OleDbDataAdapter(CType(strSELECT, String), objAccessOLEDBconnection)
         objdatasetTSType = New System.Data.DataSet
         objdatasetTSType.Clear()
         Try

@@ -17,7 +17,7 @@ Public Class LANTEROTimeSeriesOp
     Sub New(ByVal TimeSeries As LANTEROTimeSeries)
         BaseTS = TimeSeries
         ReDim dDateTimes(BaseTS.TSDateTimes.GetLength(0))
-        dDateTimes = BaseTS.TSDateTimes
+        dDateTimes = BaseTS.TSDateTimes.Clone()
     End Sub
     Public Sub AddTimeSeriesToList(ByVal TimeSeries As LANTEROTimeSeries, ByVal MathOp As MathOp)
         ' Each list entry is a two-slot array: series at 0, operation at 1. The indexer and

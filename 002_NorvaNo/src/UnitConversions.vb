@@ -69,9 +69,8 @@ Module UnitConversions
             InTSConv.Units = ToUnits
             'yes 
             For Y = 0 To InTSConv.TSValues.GetLength(0) - 1
-                ' Only column 1 of each row is scaled. For example, a factor of 0.001 turns 2500
-                ' into 2.5.
-                InTSConv.TSValues(Y, 1) = InTSConv.TSValues(Y, 1) * UnitConversion
+                ' Each value is scaled. For example, a factor of 0.001 turns 2500 into 2.5.
+                InTSConv.TSValues(Y) = InTSConv.TSValues(Y) * UnitConversion
             Next Y
 
             Return InTSConv
@@ -135,7 +134,7 @@ Module UnitConversions
         OutTS.Units = ToUnits
 
         For X = 0 To OutTS.TSValues.GetLength(0) - 1
-            OutTS.TSValues(X, 1) = OutTS.TSValues(X, 1) * ConvFact
+            OutTS.TSValues(X) = OutTS.TSValues(X) * ConvFact
         Next
         Return OutTS
 
@@ -165,7 +164,7 @@ Module UnitConversions
         OutTS.Units = ToUnits
 
         For X = 0 To OutTS.TSValues.GetLength(0) - 1
-            OutTS.TSValues(X, 1) = OutTS.TSValues(X, 1) * ConvFact
+            OutTS.TSValues(X) = OutTS.TSValues(X) * ConvFact
         Next
         Return OutTS
     End Function
@@ -193,7 +192,7 @@ Module UnitConversions
         OutTS.Units = ToUnits
 
         For X = 0 To OutTS.TSValues.GetLength(0) - 1
-            OutTS.TSValues(X, 1) = OutTS.TSValues(X, 1) * ConvFact
+            OutTS.TSValues(X) = OutTS.TSValues(X) * ConvFact
         Next
         Return OutTS
     End Function
@@ -297,7 +296,7 @@ Module UnitConversions
                 End If
 
             Case LANTEROTimeSeries.UnitTypeEnum.MassFlowrate
-                If ToUnitType = LANTEROTimeSeries.UnitTypeEnum.Concentration Then
+                If ToUnitType = LANTEROTimeSeries.UnitTypeEnum.Mass Then
                     FromME = ConvertSameTypeUnits(InTS.Units, "kg/s")
                     ToME = ConvertSameTypeUnits("kg", ToUnits)
                 End If
@@ -352,10 +351,10 @@ Module UnitConversions
         ' The first total is always 0, so the value at index 0 is never added. The total at X is Y
         ' times the sum of the inputs 1..X. For example, hourly inputs 2, 3, 4 with Y = 3600 give
         ' 0, 10800, 25200.
-        OutTS.TSValues(0, 1) = 0
+        OutTS.TSValues(0) = 0
         'go through TS and seconds time series accounting for scaled addition
         For X = 1 To OutTS.TSValues.GetLength(0) - 1
-            OutTS.TSValues(X, 1) = OutTS.TSValues(X - 1, 1) + (InTS.TSValues(X, 1) * Y)
+            OutTS.TSValues(X) = OutTS.TSValues(X - 1) + (InTS.TSValues(X) * Y)
         Next
 
         Return OutTS
@@ -460,7 +459,7 @@ Module UnitConversions
         For X = 0 To OutTS.TSValues.GetLength(0) - 1
             ' Each value is scaled on its own. Unlike the time integration, nothing accumulates
             ' and the data type is kept.
-            OutTS.TSValues(X, 1) = InTS.TSValues(X, 1) * Y
+            OutTS.TSValues(X) = InTS.TSValues(X) * Y
         Next
         Return OutTS
     End Function
@@ -489,8 +488,8 @@ Module UnitConversions
         strassemblylocation = System.Reflection.Assembly.GetExecutingAssembly.Location
         ' Conversions.xml is read from the folder of the executing assembly, not from the working
         ' directory.
-        strTempBreak = strassemblylocation.LastIndexOf("\") 'find last "\" everything before 
-        'the last "\" is the interactive apps path
+        strTempBreak = strassemblylocation.LastIndexOf(System.IO.Path.DirectorySeparatorChar) 'find last separator everything before 
+        'the last separator is the interactive apps path
         InteractiveAppPath = strassemblylocation.Substring(0, strTempBreak) 'creates a new string from
         'original from 0 to strTempBreak lenth
         Try
