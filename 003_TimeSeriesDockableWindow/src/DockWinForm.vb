@@ -89,11 +89,11 @@ Public Class DockWinForm
                 Dim pChart As OWC10.ChChart = pSeries.Parent
                 Dim pAxis As ChAxis
                 Dim isXY As Boolean = False
-                ' A chart with a value axis is treated as XY. Only time series charts without one
-                ' get the Series Type submenu.
+                ' A chart with a value axis besides the left one, which always holds values, is
+                ' treated as XY. Only time series charts get the Series Type submenu.
                 For i As Integer = 0 To pChart.Axes.Count - 1
                     pAxis = pChart.Axes(i)
-                    If pAxis.Type = ChartAxisTypeEnum.chValueAxis Then
+                    If pAxis.Type = ChartAxisTypeEnum.chValueAxis And pAxis.Position <> OWC10.ChartAxisPositionEnum.chAxisPositionLeft Then
                         isXY = True
                         Exit For
                     End If
@@ -704,10 +704,10 @@ Public Class DockWinForm
 
                     Case OWC10.ChartChartTypeEnum.chChartTypeScatterMarkers
                         For j = 0 To pSeries.Points.Count - 1
-                            ' For scatter series, Y values go in the DateTime column and X values
-                            ' in the value column.
-                            objSheet.Cells(2 + j, optCol).Value = pSeries.Points.Item(j).GetValue(OWC10.ChartDimensionsEnum.chDimYValues)
-                            objSheet.Cells(2 + j, dblValueCol).Value = pSeries.Points.Item(j).GetValue(OWC10.ChartDimensionsEnum.chDimXValues)
+                            ' For scatter series, X values (the dates) go in the DateTime column and
+                            ' Y values in the value column.
+                            objSheet.Cells(2 + j, optCol).Value = pSeries.Points.Item(j).GetValue(OWC10.ChartDimensionsEnum.chDimXValues)
+                            objSheet.Cells(2 + j, dblValueCol).Value = pSeries.Points.Item(j).GetValue(OWC10.ChartDimensionsEnum.chDimYValues)
                         Next
 
                         objSeries = objChart.SeriesCollection.NewSeries
@@ -725,8 +725,8 @@ Public Class DockWinForm
                         End With
                     Case OWC10.ChartChartTypeEnum.chChartTypeScatterLine
                         For j = 0 To pSeries.Points.Count - 1
-                            objSheet.Cells(2 + j, optCol).Value = pSeries.Points.Item(j).GetValue(OWC10.ChartDimensionsEnum.chDimYValues)
-                            objSheet.Cells(2 + j, dblValueCol).Value = pSeries.Points.Item(j).GetValue(OWC10.ChartDimensionsEnum.chDimXValues)
+                            objSheet.Cells(2 + j, optCol).Value = pSeries.Points.Item(j).GetValue(OWC10.ChartDimensionsEnum.chDimXValues)
+                            objSheet.Cells(2 + j, dblValueCol).Value = pSeries.Points.Item(j).GetValue(OWC10.ChartDimensionsEnum.chDimYValues)
                         Next
 
                         objSeries = objChart.SeriesCollection.NewSeries

@@ -45,7 +45,7 @@ Public NotInheritable Class OpenDockWinCmd
     Public Sub New()
         Dim subBasePath As String
         Dim thisdll As String = Me.GetType().Assembly.Location
-        subBasePath = thisdll.Substring(0, thisdll.LastIndexOf("\"))
+        subBasePath = thisdll.Substring(0, thisdll.LastIndexOf(System.IO.Path.DirectorySeparatorChar))
         Try
             ' The resource name must match the embedded bitmap; if it is absent the command
             ' still loads, only without an icon.

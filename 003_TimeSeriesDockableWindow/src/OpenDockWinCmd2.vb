@@ -3,7 +3,6 @@
 ''' visible.
 ''' </summary>
 <ComClass(OpenDockWinCmd2.ClassId, OpenDockWinCmd2.InterfaceId, OpenDockWinCmd2.EventsId)> _
-<Runtime.InteropServices.ClassInterface(Runtime.InteropServices.ClassInterfaceType.None)> _
 <Runtime.InteropServices.ProgId("TimeSeriesDockableWindow.OpenDockWinCmd2")> _
 Public NotInheritable Class OpenDockWinCmd2
     Inherits ESRI.ArcGIS.Utility.BaseClasses.BaseCommand
@@ -47,7 +46,7 @@ Public NotInheritable Class OpenDockWinCmd2
         Dim bmpPath As String
         Dim thisDllName As String
         thisDllName = Me.GetType.Assembly.Location
-        bmpPath = thisDllName.Substring(0, thisDllName.LastIndexOf("\"))
+        bmpPath = thisDllName.Substring(0, thisDllName.LastIndexOf(System.IO.Path.DirectorySeparatorChar))
 
         Try
             m_bitmap = New System.Drawing.Bitmap(Me.GetType().Assembly.GetManifestResourceStream(Me.GetType(), "GRAPH15.bmp"))

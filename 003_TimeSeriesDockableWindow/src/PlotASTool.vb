@@ -3,7 +3,6 @@
 ''' in the dockable window. Layer, series type and date range stay in fields between clicks.
 ''' </summary>
 <ComClass(PlotASTool.ClassId, PlotASTool.InterfaceId, PlotASTool.EventsId)> _
-<Runtime.InteropServices.ClassInterface(Runtime.InteropServices.ClassInterfaceType.None)> _
 <Runtime.InteropServices.ProgId("TimeSeriesDockableWindow.PlotASTool")> _
 Public NotInheritable Class PlotASTool
     Inherits ESRI.ArcGIS.Utility.BaseClasses.BaseTool
@@ -52,7 +51,7 @@ Public NotInheritable Class PlotASTool
         Dim bmpPath As String
         Dim thisDllName As String
         thisDllName = Me.GetType.Assembly.Location
-        bmpPath = thisDllName.Substring(0, thisDllName.LastIndexOf("\"))
+        bmpPath = thisDllName.Substring(0, thisDllName.LastIndexOf(System.IO.Path.DirectorySeparatorChar))
 
         ' Base class BaseCommand implements most of the ICommand methods.
         ' Set the protected members during construction.

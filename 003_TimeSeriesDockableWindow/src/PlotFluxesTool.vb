@@ -146,7 +146,7 @@ Public NotInheritable Class PlotFluxesTool
         Dim myAssembly As System.Reflection.Assembly = Me.GetType.Assembly
         Dim assemblyPath As String = myAssembly.Location
 
-        strFolderName = assemblyPath.Substring(0, assemblyPath.LastIndexOf("\"))
+        strFolderName = assemblyPath.Substring(0, assemblyPath.LastIndexOf(System.IO.Path.DirectorySeparatorChar))
 
         Try
             'the name of the bitmap resource must be in the form 

@@ -11,13 +11,13 @@ Imports ESRI.ArcGIS.Geometry
 Imports ESRI.ArcGIS.Carto
 Imports ESRI.ArcGIS.esriSystem
 
-<Guid("7F36B82F-D597-4EDD-B2B0-8FC7CCF56DCE"), ClassInterface(ClassInterfaceType.None), ComClass(PlotRSTool.ClassId, PlotRSTool.InterfaceId, PlotRSTool.EventsId), ProgId("TimeSeriesDockableWindow.PlotRSTool")> _
+<ComClass(PlotRSTool.ClassId, PlotRSTool.InterfaceId, PlotRSTool.EventsId), ProgId("TimeSeriesDockableWindow.PlotRSTool")> _
 Public NotInheritable Class PlotRSTool
     Inherits ESRI.ArcGIS.Utility.BaseClasses.BaseTool
 
 #Region "Class Constants"
     ''' <summary>
-    ''' These IDs must stay equal to the Guid attribute and the ComClass arguments above, or COM
+    ''' These IDs must stay equal to the ComClass arguments above, or COM
     ''' registration will not match the class.
     ''' </summary>
     Public Const ClassId As String = "7F36B82F-D597-4EDD-B2B0-8FC7CCF56DCE"
@@ -59,7 +59,7 @@ Public NotInheritable Class PlotRSTool
         Dim s As String
 
         Dim t As String = Me.GetType.Assembly.Location
-        s = t.Substring(0, t.LastIndexOf("\"))
+        s = t.Substring(0, t.LastIndexOf(System.IO.Path.DirectorySeparatorChar))
         Try 'Look for resources in the assembly where the class is defined.
             Dim resources As New System.Resources.ResourceManager("EsriSamples.PanToolVBNet", Me.GetType.Assembly)
             MyBase.m_bitmap = CType(resources.GetObject("Pan_Bmp"), System.Drawing.Bitmap)
@@ -230,7 +230,7 @@ Public NotInheritable Class PlotRSTool
 
             .Axes(0).HasTitle = True
             .Axes(0).Title.Caption = ts.Variable & " (" & ts.Units & ")"
-            .Axes(0).Scaling.Type = OWC10.ChartScaleTypeEnum.chScaleLinear
+            .Axes(0).Scaling.Type = OWC10.ChartScaleTypeEnum.chScaleTypeLinear
         End With
     End Sub
 

@@ -59,7 +59,7 @@ Public NotInheritable Class TableSetupCmd
 
         strPath = Me.GetType.Assembly.Location
 
-        iloc = strPath.LastIndexOf("\")
+        iloc = strPath.LastIndexOf(System.IO.Path.DirectorySeparatorChar)
         strPath = strPath.Substring(0, iloc)
 
         'Add code to create the bitmap
