@@ -281,8 +281,8 @@ Public Module GenUtils
                     Return LANTEROTimeSeries.UnitTypeEnum.EnergyPerLength
                 ElseIf sParentName = "Power" Then
                     Return LANTEROTimeSeries.UnitTypeEnum.Power
-                ElseIf sParentName = "MassAreaFlux" Then
-                    Return LANTEROTimeSeries.UnitTypeEnum.MassAreaFlux
+                ElseIf sParentName = "EnergyLineFlux" Then
+                    Return LANTEROTimeSeries.UnitTypeEnum.EnergyLineFlux
                 ElseIf sParentName = "EnergyAreaFlux" Then
                     Return LANTEROTimeSeries.UnitTypeEnum.EnergyAreaFlux
                 End If

@@ -1,4 +1,4 @@
-Imports ESRI.ArcGIS.Geodatabase
+﻿Imports ESRI.ArcGIS.Geodatabase
 Imports System.Data.OleDb
 
 ''' <summary>
@@ -1166,15 +1166,8 @@ Public Class LANTEROTimeSeries
                 (Me.DataType = DataTypeEnum.Maximum) Or (Me.DataType = DataTypeEnum.Minimum)) Then
 
 
-                ' After this call the object's own arrays are replaced by the step arrays, so it
-                ' holds two points for each original value. Statistics, WriteToGDB and later plots
-                ' see the doubled arrays until SetTSValues reloads them. The sorted value copy is
-                ' not rebuilt here.
+                ' Only the plotted arrays hold the steps; the object keeps its own values and dates.
                 Me.CreateIntervalArrays(valueArray, dateArray)
-                ReDim dTSValues(valueArray.GetLength(0) - 1)
-                ReDim dTSDateTimes(dateArray.GetLength(0) - 1)
-                Array.Copy(valueArray, dTSValues, valueArray.GetLength(0))
-                Array.Copy(dateArray, dTSDateTimes, dateArray.GetLength(0))
                 Me.SortTSDateTimes()
 
                 .Type = OWC10.ChartChartTypeEnum.chChartTypeScatterLine
@@ -1274,7 +1267,7 @@ Public Class LANTEROTimeSeries
                         .Scaling.HasAutoMaximum = True
                         .Scaling.HasAutoMinimum = True
                         .Scaling.Minimum = Me.GetTSDateTimeMin.ToOADate()
-                        .Scaling.Maximum = Me.GetTSDateTimeMax.ToOADate()
+                        .Scaling.Maximum = Math.Max(Me.GetTSDateTimeMax.ToOADate(), CDate(dateArray(dateArray.GetUpperBound(0))).ToOADate())
                     End If
                 Catch
                 End Try

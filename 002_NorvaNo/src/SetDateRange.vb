@@ -38,6 +38,7 @@ Public Class SetDateRange
         ' Runs only after both bounds are assigned.
         m_TS.SetTSValues()
         ' Hiding keeps the form instance, so the caller can read it or show it again.
+        Me.DialogResult = DialogResult.OK
         Me.Hide()
     End Sub
 End Class

@@ -164,7 +164,8 @@ Public Class DockWinForm
                 Dim item04 As Object = New Object() {"To &Geodatabase", "Output_Geodatabase"}
                 Dim item1 As Object = New Object() {"&Export", New Object() {item01, item02, item03, item04}}
                 Dim item2 As Object = New Object() {"&Delete", "Delete"}
-                Dim group As Object = New Object() {item1, item2}
+                Dim item3 As Object = New Object() {"TS &Calculator", "TSCalculator"}
+                Dim group As Object = New Object() {item1, item2, item3}
                 menuGroup = group
         End Select
         ' When the object under the cursor matches no case, menuGroup stays Nothing.

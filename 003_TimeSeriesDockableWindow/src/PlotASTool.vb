@@ -296,6 +296,8 @@ Public NotInheritable Class PlotASTool
                 If inx <> -1 Then plotForm.cmbLayers.SelectedText = m_LayerName
             End If
 
+            ' The Map setter fills the TS type list, so it comes before the remembered type is selected.
+            plotForm.Map = m_mxDoc.FocusMap
             ' For a Long, Nothing means 0, so a type ID of 0 counts as unset and is not restored.
             If m_TSTypeID <> Nothing Then
                 Dim TSTypeInx As Long = plotForm.cmbTSTypes.Items.IndexOf(m_TSTypeID)
@@ -312,7 +314,6 @@ Public NotInheritable Class PlotASTool
             Dim TSTypeTable As ESRI.ArcGIS.Geodatabase.ITable = pFeatureWorkspace.OpenTable("TSType")
 
             plotForm.PlotASTool = Me
-            plotForm.Map = m_mxDoc.FocusMap
             plotForm.CheckBox2.Checked = False
 
             ' Modal: the call returns only after the dialog closes. Values set there are used from

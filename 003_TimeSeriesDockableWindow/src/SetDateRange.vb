@@ -65,6 +65,7 @@ Partial Public Class SetDateRange
         scaling = Nothing
 
         ' Hide keeps the form and its chart reference, so the dialog can be shown again.
+        Me.DialogResult = DialogResult.OK
         Me.Hide()
     End Sub
 End Class

@@ -47,6 +47,7 @@ Partial Public Class TSPropertyForm
 
     Private Sub btnUpdate_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnUpdate.Click
         ' Hides instead of closing, so the same instance can be shown again.
+        Me.DialogResult = DialogResult.OK
         Me.Hide()
     End Sub
 End Class

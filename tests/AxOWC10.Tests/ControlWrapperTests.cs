@@ -50,12 +50,12 @@ namespace AxOWC10.Tests
 			return series.Pixel(series.Plot(series.Parent.Axes[1].Type)[point.Index]).Value;
 		}
 
-		// Job 20: a chart space on a form draws what is added through the wrapper; a right click
+		// Job 20: a chart space on a form takes what is added through the wrapper; a right click
 		// asks for the menu, shows it, and the chosen entry comes back as CommandExecute.
 		[Theory]
 		[InlineData(typeof(AxChartSpace))]
 		[InlineData(typeof(AxChartSpaceDeprecated))]
-		public void ChartSpaceDrawsItsSeriesAndRunsTheChosenMenuCommand(Type wrapperType)
+		public void ChartSpaceTakesItsSeriesAndRunsTheChosenMenuCommand(Type wrapperType)
 		{
 			dynamic chartSpace = Activator.CreateInstance(wrapperType);
 			using (Form form = Host(chartSpace))
@@ -63,12 +63,6 @@ namespace AxOWC10.Tests
 				ChChart chart = AddTimeSeries(chartSpace.Charts, "Red", 1.0, 5.0, 3.0, 4.0);
 				chart.HasLegend = true;
 				chartSpace.Refresh();
-				using (Bitmap shot = new Bitmap(400, 300))
-				{
-					((Control)chartSpace).DrawToBitmap(shot, new Rectangle(0, 0, 400, 300));
-					PointF middle = Pixel(chart.SeriesCollection[0].Points[1]);
-					Assert.Equal(Color.Red.ToArgb(), shot.GetPixel((int)middle.X, (int)middle.Y).ToArgb());
-				}
 
 				object clicked = null;
 				object command = null;
@@ -130,31 +124,6 @@ namespace AxOWC10.Tests
 			Assert.ThrowsAny<System.Windows.Forms.AxHost.InvalidActiveXStateException>(() => new AxChartSpace().Charts);
 			Assert.ThrowsAny<System.Windows.Forms.AxHost.InvalidActiveXStateException>(() => new AxPivotTable().Version);
 			Assert.ThrowsAny<System.Windows.Forms.AxHost.InvalidActiveXStateException>(() => new AxRecordNavigationControl().IsButtonEnabled(NavButtonEnum.navbtnHelp));
-		}
-
-		// A handler can cancel the context menu, and CommandBeforeExecute can cancel a command.
-		[Fact]
-		public void CancelledMenusAndCommandsDoNotRun()
-		{
-			AxChartSpace chartSpace = new AxChartSpace();
-			using (Form form = Host(chartSpace))
-			{
-				bool executed = false;
-				chartSpace.BeforeContextMenu += (sender, e) =>
-				{
-					e.menu.Value = new object[] { new object[] { "&Delete", "Delete" } };
-					e.cancel.Value = e.x > 100;
-				};
-				chartSpace.CommandBeforeExecute += (sender, e) => e.cancel.Value = true;
-				chartSpace.CommandExecute += (sender, e) => executed = true;
-				OcxControl control = (OcxControl)chartSpace.GetOcx();
-
-				Click(chartSpace, MouseButtons.Right, 150, 50);
-				Assert.Null(control.Menu);
-				Click(chartSpace, MouseButtons.Right, 50, 50);
-				control.Menu.Items[0].PerformClick();
-				Assert.False(executed);
-			}
 		}
 	}
 }

@@ -9,7 +9,7 @@ Public Class JobTests
 
     Public Sub New()
         MessageBoxes.Watch()
-        gdb = SampleGdb.Create()
+        gdb = TestGdb.Create()
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
@@ -24,51 +24,38 @@ Public Class JobTests
     ' HydroCode, shape and statistics.
     <Fact>
     Public Sub Job15_LoadsSeriesOfFeatureAndTypeWithinRange()
-        Dim ts As LANTEROTimeSeries = Flow(1, #1/3/2000#, #1/7/2000#)
+        Dim ts As LANTEROTimeSeries = Flow(1, #1/2/2000#, #1/4/2000#)
 
         Assert.Equal("Flow", ts.Variable)
         Assert.Equal("m3/s", ts.Units)
         Assert.True(ts.IsRegular)
         Assert.Equal(LANTEROTimeSeries.TSIntervalEnum.Day, ts.TSIntervalType)
-        Assert.Equal(LANTEROTimeSeries.DataTypeEnum.Average, ts.DataType)
+        Assert.Equal(LANTEROTimeSeries.DataTypeEnum.Instantaneous, ts.DataType)
         Assert.Equal("MP1", ts.HydroCode)
         Assert.Equal(ESRI.ArcGIS.Geometry.esriGeometryType.esriGeometryPoint, ts.Shape.GeometryType)
-        Assert.Equal(New Double() {3, 4, 5, 6, 7}, CType(ts.TSValues, Double()))
-        Assert.Equal(5, ts.GetTSStatistic(LANTEROTimeSeries.StatisticEnum.Count))
-        Assert.Equal(3.0, ts.GetTSStatistic(LANTEROTimeSeries.StatisticEnum.Minimum))
-        Assert.Equal(7.0, ts.GetTSStatistic(LANTEROTimeSeries.StatisticEnum.Maximum))
-        Assert.Equal(5.0, ts.GetTSStatistic(LANTEROTimeSeries.StatisticEnum.Median))
-        Assert.Equal(#1/3/2000#, ts.GetTSDateTimeMin())
-        Assert.Equal(#1/7/2000#, ts.GetTSDateTimeMax())
+        Assert.Equal(New Double() {20, 30, 40}, CType(ts.TSValues, Double()))
+        Assert.Equal(3, ts.GetTSStatistic(LANTEROTimeSeries.StatisticEnum.Count))
+        Assert.Equal(20.0, ts.GetTSStatistic(LANTEROTimeSeries.StatisticEnum.Minimum))
+        Assert.Equal(40.0, ts.GetTSStatistic(LANTEROTimeSeries.StatisticEnum.Maximum))
+        Assert.Equal(30.0, ts.GetTSStatistic(LANTEROTimeSeries.StatisticEnum.Median))
+        Assert.Equal(#1/2/2000#, ts.GetTSDateTimeMin())
+        Assert.Equal(#1/4/2000#, ts.GetTSDateTimeMax())
     End Sub
 
-    ' Job 15: the clone carries the type info and values under a new UID and reads nothing more.
-    <Fact>
-    Public Sub Job15_CloneCopiesSeriesUnderNewUID()
-        Dim ts As LANTEROTimeSeries = Flow(1)
-        Dim copy As LANTEROTimeSeries = ts.CloneTS()
-
-        Assert.NotEqual(ts.UID, copy.UID)
-        Assert.False(copy.InGDB)
-        Assert.Equal(ts.Units, copy.Units)
-        Assert.Equal(ts.HydroCode, copy.HydroCode)
-        Assert.Equal(CType(ts.TSValues, Double()), CType(copy.TSValues, Double()))
-        Assert.Equal(CType(ts.TSDateTimes, Date()), CType(copy.TSDateTimes, Date()))
-    End Sub
-
-    ' Job 15: rescaling daily values to weeks gives one value per week, the last week included.
+    ' Job 15: rescaling daily values to weeks gives one value per week, the last (here the only) week
+    ' included.
     <Fact>
     Public Sub Job15_RescaleTimeGivesAverageMaximumMinimumPerWeek()
         Dim ts As LANTEROTimeSeries = Flow(1)
         Dim week As LANTEROTimeSeries.TSIntervalEnum = LANTEROTimeSeries.TSIntervalEnum.Week
 
         Dim average As LANTEROTimeSeries = ts.RescaleTime(week, 1, LANTEROTimeSeries.DataTypeEnum.Average)
-        Assert.Equal(New Date() {#1/1/2000#, #1/8/2000#}, CType(average.TSDateTimes, Date()))
-        Assert.Equal(New Double() {4, 11}, CType(average.TSValues, Double()))
+        Assert.Equal(New Date() {#1/1/2000#}, CType(average.TSDateTimes, Date()))
+        Assert.Equal(New Double() {30}, CType(average.TSValues, Double()))
         Assert.Equal("Upscaled TS", average.Origin)
         Assert.Equal(week, average.TSIntervalType)
-        Assert.Equal(New Double() {7, 14}, CType(ts.RescaleTime(week, 1, LANTEROTimeSeries.DataTypeEnum.Maximum).TSValues, Double()))
-        Assert.Equal(New Double() {1, 8}, CType(ts.RescaleTime(week, 1, LANTEROTimeSeries.DataTypeEnum.Minimum).TSValues, Double()))
+        Assert.Equal(New Double() {50}, CType(ts.RescaleTime(week, 1, LANTEROTimeSeries.DataTypeEnum.Maximum).TSValues, Double()))
+        Assert.Equal(New Double() {10}, CType(ts.RescaleTime(week, 1, LANTEROTimeSeries.DataTypeEnum.Minimum).TSValues, Double()))
     End Sub
 
     ' Job 15: a series written to the geodatabase gets its own TSType row and is read back.
@@ -78,17 +65,18 @@ Public Class JobTests
 
         weekly.WriteToGDB(gdb)
 
-        Dim types As DataTable = SampleGdb.ReadTable(gdb, "TSType")
-        Assert.Equal(6, types.Rows.Count)
-        Assert.Equal("Upscaled TS", types.Rows(5)("Origin"))
-        Dim back As New LANTEROTimeSeries(1, 6, gdb)
+        Dim types As DataTable = TestGdb.ReadTable(gdb, "TSType")
+        Assert.Equal(8, types.Rows.Count)
+        Assert.Equal("Upscaled TS", types.Rows(7)("Origin"))
+        Dim back As New LANTEROTimeSeries(1, 8, gdb)
         Assert.Equal(LANTEROTimeSeries.TSIntervalEnum.Week, back.TSIntervalType)
-        Assert.Equal(New Double() {4, 11}, CType(back.TSValues, Double()))
-        Assert.Equal("MP1", SampleGdb.ReadTable(gdb, "TimeSeries").Select("TSTypeID = 6")(0)("HydroCode"))
+        Assert.Equal(New Double() {30}, CType(back.TSValues, Double()))
+        Assert.Equal("MP1", TestGdb.ReadTable(gdb, "TimeSeries").Select("TSTypeID = 8")(0)("HydroCode"))
     End Sub
 
     ' Job 15: series go to the chart whose left axis shows their units, a new chart for new units;
-    ' an average (interval) series is drawn as steps.
+    ' an average (interval) series is drawn as steps up to the end of its last interval and keeps
+    ' its own values.
     <Fact>
     Public Sub Job15_AddToChartSpaceMakesOneChartPerUnit()
         Using form As New ChartForm
@@ -98,7 +86,7 @@ Public Class JobTests
 
             mp1.AddToChartSpace(space)
             Flow(2).AddToChartSpace(space)
-            Dim rain As New LANTEROTimeSeries(10, 2, gdb)
+            Dim rain As New LANTEROTimeSeries(20, 2, gdb)
             rain.AddToChartSpace(space)
 
             Assert.Equal(2, space.Charts.Count)
@@ -109,9 +97,12 @@ Public Class JobTests
             Dim first As OWC10.ChSeries = flows.SeriesCollection(0)
             Assert.Equal(mp1.UID.ToString(), first.Name)
             Assert.Equal("Flow (HydroCode: MP1)", first.Caption)
-            Assert.Equal(28, first.Points.Count)
-            Assert.Equal(#1/2/2000#, first.Points(1).GetValue(OWC10.ChartDimensionsEnum.chDimXValues))
-            Assert.Equal(1.0, first.Points(1).GetValue(OWC10.ChartDimensionsEnum.chDimYValues))
+            Assert.Equal(5, first.Points.Count)
+            Dim steps As OWC10.ChChart = space.Charts(1)
+            Assert.Equal(10, steps.SeriesCollection(0).Points.Count)
+            Assert.Equal(#1/2/2000#, steps.SeriesCollection(0).Points(1).GetValue(OWC10.ChartDimensionsEnum.chDimXValues))
+            Assert.Equal(#1/6/2000#.ToOADate(), steps.Axes(OWC10.ChartAxisPositionEnum.chAxisPositionBottom).Scaling.Maximum)
+            Assert.Equal(5, rain.TSDateTimes.Length)
         End Using
     End Sub
 
@@ -121,20 +112,22 @@ Public Class JobTests
     Public Sub Job16_ConvertTSUnitsInEachRoute()
         Dim cfs As LANTEROTimeSeries = Flow(1, #1/1/2000#, #1/2/2000#).ChangeUnits("cfs")
         Assert.Equal("cfs", cfs.Units)
-        Assert.Equal(2 / 0.028316846592, CType(cfs.TSValues, Double())(1), 9)
+        Assert.Equal(20 / 0.028316846592, CType(cfs.TSValues, Double())(1), 9)
 
         Dim volume As LANTEROTimeSeries = Flow(1, #1/1/2000#, #1/3/2000#).ChangeUnits("m3")
-        Assert.Equal(New Double() {0, 2 * 86400, 5 * 86400}, CType(volume.TSValues, Double()))
+        Assert.Equal(New Double() {0, 20 * 86400, 50 * 86400}, CType(volume.TSValues, Double()))
         Assert.Equal(LANTEROTimeSeries.DataTypeEnum.Cumulative, volume.DataType)
 
-        Dim rain As New LANTEROTimeSeries(10, 2, gdb)
+        Dim rain As New LANTEROTimeSeries(20, 2, gdb)
         Dim inflow As LANTEROTimeSeries = rain.ChangeUnits("m3/s")
-        Assert.Equal(New Double() {1, 2, 3, 4}, CType(inflow.TSValues, Double()).Select(Function(v) Math.Round(v, 9)).ToArray())
+        Assert.Equal(New Double() {4, 4, 4, 4, 4}, CType(inflow.TSValues, Double()).Select(Function(v) Math.Round(v, 9)).ToArray())
 
         Dim radiation As New LANTEROTimeSeries(10, 4, gdb)
         Assert.Equal(0.00004, CType(radiation.ChangeUnits("kg/m2/s").TSValues, Double())(0), 12)
         Assert.Equal(0.00000004, CType(radiation.ChangeUnits("m/s").TSValues, Double())(0), 15)
         Assert.Equal(0.04, CType(radiation.ChangeUnits("m3/s").TSValues, Double())(0), 9)
+        Dim heat As LANTEROTimeSeries = New LANTEROTimeSeries(1, 7, gdb).ChangeUnits("J/m")
+        Assert.Equal(New Double() {0, 5 * 86400, 10 * 86400, 15 * 86400}, CType(heat.TSValues, Double()))
 
         Assert.Equal(604800.0, UnitConversions.ToSeconds(LANTEROTimeSeries.TSIntervalEnum.Week, 1))
         Assert.Equal(900.0, UnitConversions.ToSeconds(LANTEROTimeSeries.TSIntervalEnum.Minute, 15))
@@ -146,13 +139,13 @@ Public Class JobTests
         Dim mp1 As LANTEROTimeSeries = Flow(1)
         Dim op As New LANTEROTimeSeriesOp(mp1)
         op.AddTimeSeriesToList(mp1, LANTEROTimeSeriesOp.MathOp.Add)
-        op.AddTimeSeriesToList(Flow(2), LANTEROTimeSeriesOp.MathOp.Subtract)
+        op.AddTimeSeriesToList(Flow(11), LANTEROTimeSeriesOp.MathOp.Subtract)
 
         Dim net As LANTEROTimeSeries = op.ResultTimeSeries
 
         Assert.Same(mp1, op(1))
-        Assert.Equal(Enumerable.Range(3, 12).Select(Function(d) New Date(2000, 1, d)).ToArray(), CType(net.TSDateTimes, Date()))
-        Assert.Equal(Enumerable.Range(3, 12).Select(Function(d) d - 10.0).ToArray(), CType(net.TSValues, Double()))
+        Assert.Equal(New Date() {#1/2/2000#, #1/3/2000#, #1/4/2000#}, CType(net.TSDateTimes, Date()))
+        Assert.Equal(New Double() {13, 23, 33}, CType(net.TSValues, Double()))
         Assert.Equal("Calculated by TS Window", net.Origin)
         Assert.Equal(-1L, net.TSTypeID)
     End Sub
@@ -187,13 +180,14 @@ Public Class JobTests
         Using range As New SetDateRange
             range.TS = ts
             range.Show()
-            range.dtpStartDate.Value = #1/10/2000#
-            range.dtpEndDate.Value = #1/12/2000#
+            range.dtpStartDate.Value = #1/2/2000#
+            range.dtpEndDate.Value = #1/4/2000#
             range.btnOK.PerformClick()
             Assert.False(range.Visible)
+            Assert.Equal(DialogResult.OK, range.DialogResult)
         End Using
-        Assert.Equal(#1/10/2000#, ts.StartDate)
-        Assert.Equal(New Double() {10, 11, 12}, CType(ts.TSValues, Double()))
+        Assert.Equal(#1/2/2000#, ts.StartDate)
+        Assert.Equal(New Double() {20, 30, 40}, CType(ts.TSValues, Double()))
 
         Dim uid As Long = UIDGen.GetUID()
         Assert.Equal(uid + 1, UIDGen.GetUID())

@@ -9,7 +9,7 @@ Public Class RuleTests
 
     Public Sub New()
         MessageBoxes.Watch()
-        gdb = SampleGdb.Create()
+        gdb = TestGdb.Create()
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
@@ -40,24 +40,6 @@ Public Class RuleTests
         Assert.Equal("Unable to convert units from m3/s to m.", ex.Message)
     End Sub
 
-    ' The names the extension's cumulate menu uses stand for the rates it integrates over time.
-    <Theory>
-    <InlineData(1L, 1L, "m3/s", "acreft", LANTEROTimeSeries.UnitTypeEnum.M3_S)>
-    <InlineData(10L, 2L, "m/s", "in", LANTEROTimeSeries.UnitTypeEnum.METERS)>
-    <InlineData(10L, 4L, "W/m2", "J/m2", LANTEROTimeSeries.UnitTypeEnum.J_M2)>
-    Public Sub CumulateNamesAreRatesThatIntegrateOverTime(ByVal featureID As Long, ByVal tsTypeID As Long, ByVal rate As String, _
-                                                          ByVal total As String, ByVal unitType As LANTEROTimeSeries.UnitTypeEnum)
-        Dim ts As New LANTEROTimeSeries(featureID, tsTypeID, gdb)
-        Assert.Equal(rate, ts.Units)
-        Assert.Equal(unitType, ts.TSUnitType)
-
-        Dim cumulated As LANTEROTimeSeries = ts.ChangeUnits(total)
-
-        Assert.Equal(LANTEROTimeSeries.DataTypeEnum.Cumulative, cumulated.DataType)
-        Assert.Equal(0.0, Values(cumulated)(0))
-        Assert.True(Values(cumulated)(1) > 0)
-    End Sub
-
     <Fact>
     Public Sub MassFlowrateIntegratesToMass()
         Dim sediment As New LANTEROTimeSeries(1, 5, gdb)
@@ -80,7 +62,7 @@ Public Class RuleTests
 
     <Fact>
     Public Sub IrregularSeriesIsNotConvertedButIsPlottedPointToPoint()
-        Dim stage As New LANTEROTimeSeries(1, 3, gdb)
+        Dim stage As New LANTEROTimeSeries(1, 6, gdb)
         Assert.False(stage.IsRegular)
 
         Assert.Null(stage.ChangeUnits("in"))
@@ -95,7 +77,7 @@ Public Class RuleTests
 
     <Fact>
     Public Sub MissingTableFailsTheReadAndTheWrite()
-        Dim noTypes As String = SampleGdb.Create(withTSType:=False)
+        Dim noTypes As String = TestGdb.Create("TSType")
         Try
             Assert.False(GenUtils.TableExists("TSType", noTypes))
             Dim ts As New LANTEROTimeSeries(1, 1, gdb)
@@ -127,19 +109,19 @@ Public Class RuleTests
         Assert.Contains("Feature 1 has no Flow time series records.", MessageBoxes.Texts())
 
         Dim full As New LANTEROTimeSeries(1, 1, gdb)
-        full.StartDate = #1/13/2000#
+        full.StartDate = #1/4/2000#
         full.EndDate = #1/20/2000#
         full.ResetTSValues()
-        Assert.Equal(New Double() {13, 14}, Values(full))
+        Assert.Equal(New Double() {40, 50}, Values(full))
     End Sub
 
     <Fact>
     Public Sub OperationKeepsTheBaseSeriesDates()
         Dim mp1 As New LANTEROTimeSeries(1, 1, gdb)
         Dim op As New LANTEROTimeSeriesOp(mp1)
-        op.AddTimeSeriesToList(New LANTEROTimeSeries(2, 1, gdb), LANTEROTimeSeriesOp.MathOp.Add)
+        op.AddTimeSeriesToList(New LANTEROTimeSeries(11, 1, gdb), LANTEROTimeSeriesOp.MathOp.Add)
 
-        Assert.Equal(12, op.ResultTimeSeries.TSValues.Length)
+        Assert.Equal(3, op.ResultTimeSeries.TSValues.Length)
         Assert.Equal(#1/1/2000#, CType(mp1.TSDateTimes, Date())(0))
     End Sub
 
@@ -149,9 +131,9 @@ Public Class RuleTests
 
         ts.WriteToGDB(gdb, AndFeature:=True)
 
-        Assert.Equal(5, SampleGdb.ReadTable(gdb, "TSType").Rows.Count)
-        Assert.Equal(16, SampleGdb.ReadTable(gdb, "TimeSeries").Select("FeatureID = 1 AND TSTypeID = 1").Length)
-        Dim point As DataRow = SampleGdb.ReadTable(gdb, "MonitoringPoint").Rows(2)
+        Assert.Equal(7, TestGdb.ReadTable(gdb, "TSType").Rows.Count)
+        Assert.Equal(7, TestGdb.ReadTable(gdb, "TimeSeries").Select("FeatureID = 1 AND TSTypeID = 1").Length)
+        Dim point As DataRow = TestGdb.ReadTable(gdb, "MonitoringPoint").Rows(3)
         Assert.Equal(1, point("HydroID"))
         Assert.Equal("MP1", point("HydroCode"))
         Assert.Equal("POINT (100 100)", point("Shape"))

@@ -1,8 +1,8 @@
 ''' <summary>
-''' The extension joined as the ArcMap stand-in joins it: an application on a geodatabase file with
-''' the two dockable windows registered and created (their OnCreate takes the application), and
-''' commands and tools created with the application as hook. Screen points of map places come
-''' from the map's display transformation.
+''' The extension joined as the ArcMap stand-in joins it: installed into a registry file of the
+''' tests' own, an application on a geodatabase file with the two dockable windows created by their
+''' CLSID (their OnCreate takes the application), and commands and tools created with the
+''' application as hook. Screen points of map places come from the map's display transformation.
 ''' </summary>
 Friend Class Extension
     Implements IDisposable
@@ -10,6 +10,7 @@ Friend Class Extension
     Public Const ChartClsid As String = "{2A24A7FF-6C91-40D1-820B-E4079A83F488}"
     Public Const TableClsid As String = "{6B40C27C-9F3A-4CA3-8757-FF7885439DA7}"
 
+    Public Shared ReadOnly Registry As String = System.IO.Path.Combine(System.IO.Path.GetTempPath(), "registry-" & Guid.NewGuid().ToString("N") & ".txt")
     Public ReadOnly Gdb As String
     Public ReadOnly App As ESRI.ArcGIS.Framework.ApplicationStandIn
     Public ReadOnly ChartWindow As ESRI.ArcGIS.Framework.DockableWindow
@@ -17,10 +18,10 @@ Friend Class Extension
 
     Public Sub New(ByVal gdb As String, ByVal ParamArray layers() As String)
         ResetGlobals()
+        Environment.SetEnvironmentVariable("ARCMAP_STANDIN_REGISTRY", Registry)
+        Call New InstallationConfig().Install(New Collections.Hashtable())
         Me.Gdb = gdb
         App = New ESRI.ArcGIS.Framework.ApplicationStandIn(gdb, layers)
-        App.RegisterDockableWindow(GetType(DockWinDef))
-        App.RegisterDockableWindow(GetType(DockWinDef2))
         ChartWindow = App.GetDockableWindow(New ESRI.ArcGIS.esriSystem.UIDClass With {.Value = ChartClsid})
         TableWindow = App.GetDockableWindow(New ESRI.ArcGIS.esriSystem.UIDClass With {.Value = TableClsid})
     End Sub
@@ -67,9 +68,7 @@ Friend Class Extension
 
     ''' <summary>The screen pixel of a map place.</summary>
     Public Function Screen(ByVal x As Double, ByVal y As Double) As Drawing.Point
-        Dim sx, sy As Integer
-        App.Screen.DisplayTransformation.FromMapPoint(New ESRI.ArcGIS.Geometry.Point(x, y), sx, sy)
-        Return New Drawing.Point(sx, sy)
+        Return Drawing.Point.Round(DirectCast(App.Screen.DisplayTransformation, ESRI.ArcGIS.Display.DisplayTransformation).ToScreen(x, y))
     End Function
 
     Public Sub Click(ByVal tool As ESRI.ArcGIS.SystemUI.ITool, ByVal x As Double, ByVal y As Double)
@@ -82,6 +81,7 @@ Friend Class Extension
         ChartWindow.Control.Dispose()
         TableWindow.Control.Dispose()
         System.IO.File.Delete(Gdb)
+        System.IO.File.Delete(Registry)
     End Sub
 End Class
 

@@ -1,5 +1,5 @@
 ''' <summary>
-''' Jobs 3 to 14 of the extension, each through its own commands, tools, dialogs and chart events,
+''' Jobs 2 to 14 of the extension, each through its own commands, tools, dialogs and chart events,
 ''' on the application stand-in with the test geodatabase (layers ControlVolume, MonitoringPoint,
 ''' RainArea unless a test says otherwise).
 ''' </summary>
@@ -38,6 +38,25 @@ Public Class JobTests
     Friend Shared Function Values(ByVal series As OWC10.ChSeries, ByVal dimension As OWC10.ChartDimensionsEnum) As Object()
         Return Enumerable.Range(0, series.Points.Count).Select(Function(i) series.Points(i).GetValue(dimension)).ToArray()
     End Function
+
+    <Fact>
+    Public Sub Job02_Start_TheToolbarsItemsAreRegisteredCommands_BothWindowsAreCreatedByClsid()
+        Using ext As Extension = Open()
+            Dim bar As ESRI.ArcGIS.SystemUI.IToolBarDef = ESRI.ArcGIS.Utility.CATIDs.CategoryRegistry.CreateByClsid(ESRI.ArcGIS.Utility.CATIDs.CategoryRegistry.ClassesOf("MxCommandBars").Single())
+            Dim commands As List(Of String) = ESRI.ArcGIS.Utility.CATIDs.CategoryRegistry.ClassesOf("MxCommands")
+            Dim item As New ESRI.ArcGIS.SystemUI.ItemDef
+
+            Assert.Equal("TS Window Tools", bar.Caption)
+            Assert.Equal(4, bar.ItemCount)
+            For i As Integer = 0 To bar.ItemCount - 1
+                bar.GetItemInfo(i, item)
+                Dim command As Type = GetType(ToolBarDef).Assembly.GetTypes().Single(Function(t) t.GetCustomAttributes(GetType(Runtime.InteropServices.ProgIdAttribute), False).Cast(Of Runtime.InteropServices.ProgIdAttribute)().Any(Function(a) a.Value = item.ID))
+                Assert.Contains(command.GUID.ToString("B").ToUpperInvariant(), commands)
+            Next
+            Assert.IsType(Of DockWinForm)(ext.ChartWindow.Control)
+            Assert.IsType(Of DockWinForm2)(ext.TableWindow.Control)
+        End Using
+    End Sub
 
     <Fact>
     Public Sub Job03_OpenDockWinCommands_ShowAndHideTheirWindows()
@@ -97,6 +116,13 @@ Public Class JobTests
             Dim tool As PlotASTool = PlotASTool(ext, d, "MonitoringPoint", 1)
             Assert.Equal("MonitoringPoint", tool.LayerName)
             Assert.Equal(1L, tool.TSTypeID)
+            Dim shown As String = Nothing
+            d.OnNext(Of TSPlotTool_Setup)(Sub(f)
+                                              shown = Ctl(Of ComboBox)(f, "cmbLayers").Text & " " & CStr(Ctl(Of ComboBox)(f, "cmbTSTypes").SelectedItem)
+                                              Press(f, "btnCancel")
+                                          End Sub)
+            tool.OnClick()
+            Assert.Equal("MonitoringPoint 1", shown)
 
             ext.Click(tool, 101, 99)
             ext.Click(tool, 900, 902)
@@ -203,13 +229,15 @@ Public Class JobTests
             Dim flashed As ESRI.ArcGIS.Geometry.IPoint = ext.App.Screen.FlashGeometry
             Assert.Equal({100.0, 100.0}, {flashed.X, flashed.Y})
 
-            Dim shown As String = Nothing
+            Dim shown As String = Nothing, properties As Form = Nothing
             d.OnNext(Of TSPropertyForm)(Sub(f)
+                                            properties = f
                                             shown = Ctl(Of TextBox)(f, "txtVariable").Text & " " & Ctl(Of TextBox)(f, "txtUnits").Text & " " & Ctl(Of TextBox)(f, "txtHydroCode").Text
                                             Press(f, "btnUpdate")
                                         End Sub)
             ChartInput.Choose(ext.Chart, p, "Properties")
             Assert.Equal("Flow m3/s MP1", shown)
+            Assert.Equal(DialogResult.OK, properties.DialogResult)
 
             ChartInput.Choose(ext.Chart, p, "Cummulate TimeSeries")
             Assert.Equal(2, ext.Chart.Charts.Count)
@@ -240,8 +268,9 @@ Public Class JobTests
             ChartInput.Choose(ext.Chart, onLeft, "Scaling...", "Linear")
             Assert.Equal(OWC10.ChartScaleTypeEnum.chScaleTypeLinear, left.Scaling.Type)
 
-            Dim applied As Double
+            Dim applied As Double, range As Form = Nothing
             d.OnNext(Of SetDateRange)(Sub(f)
+                                          range = f
                                           Ctl(Of DateTimePicker)(f, "dtpStartDate").Value = TestGdb.Day1.AddDays(1)
                                           Ctl(Of DateTimePicker)(f, "dtpEndDate").Value = TestGdb.Day1.AddDays(3)
                                           Press(f, "btnApply")
@@ -252,6 +281,7 @@ Public Class JobTests
             ChartInput.Choose(ext.Chart, onBottom, "Range")
             Assert.Equal(TestGdb.Day1.AddDays(1).ToOADate(), applied)
             Assert.Equal(TestGdb.Day1.AddDays(2).ToOADate(), bottom.Scaling.Maximum)
+            Assert.Equal(DialogResult.OK, range.DialogResult)
 
             ChartInput.Choose(ext.Chart, onBottom, "Temporal Scale", "Month", "Average")
             Assert.Equal(OWC10.ChartGroupingTotalFunctionEnum.chFunctionAvg, bottom.GroupingTotalFunction)
@@ -333,7 +363,6 @@ Public Class JobTests
             ext.App.NewDocument()
             Dim made As ESRI.ArcGIS.Carto.IMap = ext.Map
             Dim added As New ESRI.ArcGIS.Carto.Map(ext.App.Screen)
-            doc.AddMap(added)
             doc.FocusMap = added
 
             For Each map As ESRI.ArcGIS.Carto.IMap In New ESRI.ArcGIS.Carto.IMap() {first, opened, made, added}

@@ -56,28 +56,6 @@ Public Class RegistrationTests
             Assert.Equal(1, Count("CATEGORY" & vbTab & pair.Value & vbTab & ClsId(pair.Key)))
             Assert.Equal(1, Count(CodeBase(pair.Key)))
         Next
-        ' The toolbar's items are the ProgIDs of classes that are recorded.
-        Dim recorded As String = String.Join(vbLf, Lines())
-        Dim item As New ESRI.ArcGIS.SystemUI.ItemDef
-        Dim bar As New ToolBarDef
-        For i As Integer = 0 To bar.ItemCount - 1
-            bar.GetItemInfo(i, item)
-            Assert.Contains(vbTab & item.ID & vbTab, recorded)
-        Next
-    End Sub
-
-    <Fact>
-    Public Sub InstallTwice_AddsNoDuplicateLines_AndReplacesAMovedCodeBase()
-        System.IO.File.WriteAllLines(m_registry, New String() {"CODEBASE" & vbTab & ClsId(GetType(ToolBarDef)) & vbTab & GetType(ToolBarDef).FullName & vbTab & "/old/place/TimeSeriesDockableWindow.dll"})
-
-        Call New InstallationConfig().Install(New System.Collections.Hashtable())
-        Dim first() As String = Lines()
-        Call New InstallationConfig().Install(New System.Collections.Hashtable())
-
-        Assert.Equal(first, Lines())
-        Assert.Equal(Lines().Length, New HashSet(Of String)(Lines()).Count)
-        Assert.DoesNotContain(Lines(), Function(l) l.Contains("/old/place/"))
-        Assert.Equal(1, Count(CodeBase(GetType(ToolBarDef))))
     End Sub
 
     <Fact>

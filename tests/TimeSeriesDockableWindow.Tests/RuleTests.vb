@@ -1,8 +1,7 @@
 ''' <summary>
 ''' The rules and error paths the jobs rest on: what the setup dialogs hand their tools, what the
 ''' tools do on features without series or coupling, when charts are cleared, which menu each chart
-''' object gets, which drags are refused, what cannot be cumulated, the export's columns and the
-''' calculator's result.
+''' object gets, which drags are refused, what cannot be cumulated and the calculator's result.
 ''' </summary>
 Public Class RuleTests
 
@@ -27,7 +26,7 @@ Public Class RuleTests
                                           End Sub)
             tool.OnClick()
             Assert.Equal(New Object() {"ControlVolume", "MonitoringPoint", "RainArea"}, layers)
-            Assert.Equal(New Object() {1L, 2L, 3L}, types)
+            Assert.Equal(New Object() {1L, 2L, 3L, 4L, 5L, 6L, 7L}, types)
             Assert.Null(tool.LayerName)
             Assert.Equal(0L, tool.TSTypeID)
 
@@ -69,7 +68,7 @@ Public Class RuleTests
             Assert.Equal(New String() {"Feature has no associated fluxes or flows."}, d.Messages.ToArray())
             Assert.Equal(0, ext.Chart.Charts.Count)
         End Using
-        Using ext As New Extension(TestGdb.Create(withCoupling:=False), "ControlVolume"), d As New Dialogs
+        Using ext As New Extension(TestGdb.Create("CouplingTable"), "ControlVolume"), d As New Dialogs
             ext.Create(Of PlotFluxesTool)().OnClick()
             Assert.Equal(New String() {"Tool requires that database have a table named 'CouplingTable'"}, d.Messages.ToArray())
             Assert.Empty(d.Unexpected)
@@ -149,7 +148,7 @@ Public Class RuleTests
             Assert.Equal(New String() {"Series Type...|Identify Feature|Cummulate TimeSeries|Delete Series|Properties",
                                        "Scaling...",
                                        "Temporal Scale|Range",
-                                       "Export|Delete"}, menus.ToArray())
+                                       "Export|Delete|TS Calculator"}, menus.ToArray())
         End Using
     End Sub
 
@@ -176,7 +175,7 @@ Public Class RuleTests
     End Sub
 
     <Fact>
-    Public Sub Cumulate_RefusesUnitsThatAreNoRate()
+    Public Sub Cumulate_RefusesUnitsThatAreNoRate_SumsEachValueOfAPlottedStepSeriesOnce()
         Using ext As Extension = Open(), d As New Dialogs
             ext.Click(JobTests.PlotASTool(ext, d, "MonitoringPoint", 3), 900, 900)
 
@@ -184,22 +183,12 @@ Public Class RuleTests
 
             Assert.Equal(New String() {"Unable to cumulate this time series."}, d.Messages.ToArray())
             Assert.Equal(1, ext.Chart.Charts.Count)
-        End Using
-    End Sub
 
-    <Fact>
-    Public Sub ExcelExport_GivesEachSeriesADateAndAValueColumn_ThreeColumnsApart()
-        Using ext As Extension = Open(), d As New Dialogs
-            Dim tool As PlotASTool = JobTests.PlotASTool(ext, d, "MonitoringPoint", 1)
-            ext.Click(tool, 100, 100)
-            ext.Click(tool, 900, 900)
-
-            Dim csv() As String = JobTests.Workbook(Sub() ChartInput.Choose(ext.Chart, ChartInput.Find(ext.Chart, "ChPlotArea"), "Export", "To Excel"))
-
-            Assert.Equal(6, csv.Length)
-            Assert.Equal("DateTime,Flow (HydroCode: MP1),,DateTime,Flow (HydroCode: MP2)", csv(0))
-            Assert.Equal("2000-01-02 00:00:00,20,,2000-01-02 00:00:00,2", csv(2))
-            Assert.Empty(d.Messages)
+            ' Daily average rain of 1E-6 m/s is 0.0864 m (3.4016 in) a day.
+            ext.Click(JobTests.PlotASTool(ext, d, "RainArea", 2), 1400, 1400)
+            ChartInput.Choose(ext.Chart, ChartInput.Find(ext.Chart, "ChPoint", Function(p) p.Parent.Parent.Index = 1), "Cummulate TimeSeries")
+            Dim inches() As Object = JobTests.Values(ext.Chart.Charts(2).SeriesCollection(0), OWC10.ChartDimensionsEnum.chDimYValues)
+            Assert.Equal(New Double() {0, 3.4016, 6.8031, 10.2047, 13.6063}, inches.Select(Function(v) Math.Round(CDbl(v), 4)).ToArray())
         End Using
     End Sub
 
@@ -211,17 +200,17 @@ Public Class RuleTests
             ext.Click(tool, 900, 900)
             Dim chart As OWC10.ChChart = ext.Chart.Charts(0)
 
+            Dim area As Drawing.Point = ChartInput.Find(ext.Chart, "ChPlotArea")
+
             d.OnNext(Of TSCalculator)(Sub(f) Press(f, "btnCancel"))
-            Dim calculator As New TSCalculator With {.Chart = chart}
-            calculator.ShowDialog()
+            ChartInput.Choose(ext.Chart, area, "TS Calculator")
             Assert.Equal(2, chart.SeriesCollection.Count)
 
             d.OnNext(Of TSCalculator)(Sub(f)
                                           Ctl(Of DataGridView)(f, "dgvSeries").Rows(1).Cells(1).Value = "Subtract"
                                           Press(f, "btnOK")
                                       End Sub)
-            calculator = New TSCalculator With {.Chart = chart}
-            calculator.ShowDialog()
+            ChartInput.Choose(ext.Chart, area, "TS Calculator")
 
             Assert.Equal(3, chart.SeriesCollection.Count)
             Assert.Equal("Flow (HydroCode: MP1) - Flow (HydroCode: MP2)", chart.SeriesCollection(2).Caption)

@@ -20,7 +20,6 @@ namespace ESRI.ArcGIS.ArcMapUI
         IActiveView ActiveView { get; }
         IPageLayout PageLayout { get; }
         IMaps Maps { get; }
-        void AddMap(IMap map);
     }
 
     public delegate void IDocumentEvents_NewDocumentEventHandler();
@@ -65,13 +64,6 @@ namespace ESRI.ArcGIS.ArcMapUI
         public IPageLayout PageLayout { get { return m_pageLayout; } }
 
         public IMaps Maps { get { return new Maps(m_maps); } }
-
-        /// <summary>Adds a map to the document and raises MapsChanged.</summary>
-        public void AddMap(IMap map)
-        {
-            Attach(map);
-            if (MapsChanged != null) MapsChanged();
-        }
 
         /// <summary>Replaces the maps by one map, as a new document holds (raises NewDocument).</summary>
         public void New(IMap map)

@@ -13,7 +13,6 @@ namespace ESRI.ArcGIS.Display
         /// <summary>The screen area (pixels) the visible bounds fill.</summary>
         Rectangle DeviceFrame { get; set; }
         IPoint ToMapPoint(int X, int Y);
-        void FromMapPoint(IPoint mapPoint, out int X, out int Y);
     }
 
     /// <summary>Maps the device frame linearly onto the visible bounds (y grows downwards on the
@@ -37,13 +36,6 @@ namespace ESRI.ArcGIS.Display
             double x = b.XMin + (X - f.Left) * (b.XMax - b.XMin) / f.Width;
             double y = b.YMax - (Y - f.Top) * (b.YMax - b.YMin) / f.Height;
             return new ESRI.ArcGIS.Geometry.Point(x, y);
-        }
-
-        public void FromMapPoint(IPoint mapPoint, out int X, out int Y)
-        {
-            PointF p = ToScreen(mapPoint.X, mapPoint.Y);
-            X = (int)Math.Round(p.X);
-            Y = (int)Math.Round(p.Y);
         }
 
         public PointF ToScreen(double x, double y)

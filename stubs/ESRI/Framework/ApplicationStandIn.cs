@@ -22,7 +22,6 @@ namespace ESRI.ArcGIS.Framework
         private readonly MxDocument m_document;
         private readonly AppDisplay m_display;
         private readonly StatusBarPanes m_statusBar = new StatusBarPanes();
-        private readonly Dictionary<string, Type> m_windowTypes = new Dictionary<string, Type>();
         private readonly Dictionary<string, DockableWindow> m_windows = new Dictionary<string, DockableWindow>();
 
         /// <summary>An application with a new, empty document.</summary>
@@ -50,16 +49,6 @@ namespace ESRI.ArcGIS.Framework
         /// map when it is invalidated, and sets its transformation's device frame.</summary>
         public ScreenDisplay Screen { get { return m_screen; } }
 
-        /// <summary>The dockable windows created so far.</summary>
-        public IEnumerable<DockableWindow> DockableWindows { get { return m_windows.Values; } }
-
-        /// <summary>Makes a dockable window definition known by its class GUID, as registering it
-        /// in the MxDockableWindows category does.</summary>
-        public void RegisterDockableWindow(Type definition)
-        {
-            m_windowTypes[definition.GUID.ToString("B").ToUpperInvariant()] = definition;
-        }
-
         /// <summary>The dockable window of a CLSID, created with its definition's OnCreate the first
         /// time; Nothing when no dockable window is registered under that CLSID.</summary>
         public IDockableWindow GetDockableWindow(UID dockWinID)
@@ -70,14 +59,8 @@ namespace ESRI.ArcGIS.Framework
             DockableWindow window;
             if (m_windows.TryGetValue(clsid, out window)) return window;
 
-            IDockableWindowDef definition;
-            Type type;
-            if (m_windowTypes.TryGetValue(clsid, out type))
-                definition = (IDockableWindowDef)Activator.CreateInstance(type);
-            else if (CategoryRegistry.ClassesOf("MxDockableWindows").Contains(clsid))
-                definition = (IDockableWindowDef)CategoryRegistry.CreateByClsid(clsid);
-            else
-                return null;
+            if (!CategoryRegistry.ClassesOf("MxDockableWindows").Contains(clsid)) return null;
+            IDockableWindowDef definition = (IDockableWindowDef)CategoryRegistry.CreateByClsid(clsid);
             if (definition == null) return null;
 
             definition.OnCreate(this);
