@@ -452,7 +452,7 @@ Public Class LANTEROTimeSeries
     ''' </summary>
     Public Sub SetTSValues()
         ' Create a new connection to the Microsoft Access database
-        Dim objAccessOLEDBconnection As New OleDb.OleDbConnection
+        Dim objAccessOLEDBconnection As New System.Data.OleDb.OleDbConnection
 
         ' Set the connection string
         objAccessOLEDBconnection.ConnectionString = _
@@ -465,9 +465,9 @@ Public Class LANTEROTimeSeries
         objAccessOLEDBconnection.Open()
 
         'dimension datarow, dataadapter, and datasets
-        Dim objOLEDBdataadapter As OleDb.OleDbDataAdapter
+        Dim objOLEDBdataadapter As System.Data.OleDb.OleDbDataAdapter
         Dim intColumnCount As Integer
-        Dim objdatarowTSTypeInfo As OleDb.OleDbDataAdapter
+        Dim objdatarowTSTypeInfo As System.Data.OleDb.OleDbDataAdapter
         Dim strSELECT As Object
         Dim objdatasetTSTypeInfo As System.Data.DataSet
         Dim intTSIndex As Integer
@@ -480,7 +480,7 @@ Public Class LANTEROTimeSeries
         " AND FeatureID = " & lFeatureID & " AND (TSDateTime >= #" & _
         dStartDate & "# AND TSDateTime <= #" & dEndDate & "#)" & _
         " ORDER BY TSDateTime"
-        objdatarowTSTypeInfo = New OleDb.OleDbDataAdapter(CType(strSELECT, String), objAccessOLEDBconnection)
+        objdatarowTSTypeInfo = New System.Data.OleDb.OleDbDataAdapter(CType(strSELECT, String), objAccessOLEDBconnection)
 
 
         'No need for parameterized queries (ADO.NET command objects) because
@@ -1685,7 +1685,7 @@ Public Class LANTEROTimeSeries
     Private Sub SetTSTypeInfo()
 
         ' Create a new connection to the Microsoft Access database
-        Dim objAccessOLEDBconnection As New OleDb.OleDbConnection
+        Dim objAccessOLEDBconnection As New System.Data.OleDb.OleDbConnection
 
         ' Set the connection string
         objAccessOLEDBconnection.ConnectionString = _
@@ -1698,16 +1698,16 @@ Public Class LANTEROTimeSeries
         objAccessOLEDBconnection.Open()
 
         'dimension datarow, dataadapter, and datasets
-        Dim objOLEDBdataadapter As OleDb.OleDbDataAdapter
+        Dim objOLEDBdataadapter As System.Data.OleDb.OleDbDataAdapter
         Dim intColumnCount As Integer
-        Dim objdatarowTSTypeInfo As OleDb.OleDbDataAdapter
+        Dim objdatarowTSTypeInfo As System.Data.OleDb.OleDbDataAdapter
         Dim strSELECT As Object
         Dim objdatasetTSTypeInfo As System.Data.DataSet
 
         ' Set the create table command for TSID
         strSELECT = "SELECT * FROM " & _
             sTSTypeTable & " WHERE TSTypeID = " & lTSTypeID
-        objdatarowTSTypeInfo = New OleDb.OleDbDataAdapter(CType(strSELECT, String), objAccessOLEDBconnection)
+        objdatarowTSTypeInfo = New System.Data.OleDb.OleDbDataAdapter(CType(strSELECT, String), objAccessOLEDBconnection)
 
         'set dataset
         objdatasetTSTypeInfo = New System.Data.DataSet
@@ -1773,7 +1773,7 @@ Public Class LANTEROTimeSeries
     End Sub
     Private Sub SetHydroCode()
         ' Create a new connection to the Microsoft Access database
-        Dim objAccessOLEDBconnection As New OleDb.OleDbConnection
+        Dim objAccessOLEDBconnection As New System.Data.OleDb.OleDbConnection
         ' Set the connection string
         objAccessOLEDBconnection.ConnectionString = _
         "Provider=Microsoft.Jet.OLEDB.4.0;" & _
@@ -1783,7 +1783,7 @@ Public Class LANTEROTimeSeries
         'Open the connection
         objAccessOLEDBconnection.Open()
         'dimension datarow, dataadapter, and datasets
-        Dim objdatarowTSType As OleDb.OleDbDataAdapter
+        Dim objdatarowTSType As System.Data.OleDb.OleDbDataAdapter
         Dim strSELECT As Object
         Dim objdatasetTSType As System.Data.DataSet
         ' Set the create table command for TSID
@@ -1791,7 +1791,7 @@ Public Class LANTEROTimeSeries
             sTimeSeriesTable & " WHERE FeatureID = " & lFeatureID
         ' This query runs against sGeoDatabasePath, even when the TimeSeries table was given with
         ' its own path.
-        objdatarowTSType = New OleDb.OleDbDataAdapter(CType(strSELECT, String), objAccessOLEDBconnection)
+        objdatarowTSType = New System.Data.OleDb.OleDbDataAdapter(CType(strSELECT, String), objAccessOLEDBconnection)
         objdatasetTSType = New System.Data.DataSet
         objdatasetTSType.Clear()
         Try

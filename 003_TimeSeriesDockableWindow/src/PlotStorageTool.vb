@@ -173,7 +173,7 @@ Public NotInheritable Class PlotStorageTool
             If Not pRow Is Nothing Then
 
                 'Variable declarations and database connection
-                Dim accConnection As New OleDb.OleDbConnection
+                Dim accConnection As New System.Data.OleDb.OleDbConnection
                 accConnection.ConnectionString = "Provider=Microsoft.Jet.OLEDB.4.0;" & _
                                                 "Data Source=" & _
                                                 pFeatureLayer.FeatureClass.FeatureDataset.Workspace.PathName & _
@@ -317,7 +317,7 @@ Public NotInheritable Class PlotStorageTool
     Private Function GetStorage(ByVal lFeatureID As Long, ByVal strGeodatabase As String, Optional ByVal strTSTable As String = "TimeSeries", Optional ByVal strTSTypeTable As String = "TSType", Optional ByVal strCouplingTable As String = "CouplingTable", Optional ByVal dStartDate As Date = #1/1/1600#, Optional ByVal dEndDate As Date = #1/1/9999#) As Collection
 
         'Setting up the database connection
-        Dim oleDBCoupler As New OleDb.OleDbConnection
+        Dim oleDBCoupler As New System.Data.OleDb.OleDbConnection
         oleDBCoupler.ConnectionString = "Provider=Microsoft.Jet.OLEDB.4.0;" & _
                                         "Data Source=" & _
                                         strGeodatabase & _
@@ -328,7 +328,7 @@ Public NotInheritable Class PlotStorageTool
         Dim strSQL As Object
         ' FeatureID is a numeric column, so the Long is appended to the query without quotes.
         strSQL = "SELECT * FROM " & strCouplingTable & " WHERE FeatureID = " & lFeatureID
-        Dim oleDBDACoupler As New OleDb.OleDbDataAdapter(strSQL, oleDBCoupler)
+        Dim oleDBDACoupler As New System.Data.OleDb.OleDbDataAdapter(strSQL, oleDBCoupler)
 
         Dim dataset As New System.Data.DataSet
         dataset.Clear()

@@ -1,12 +1,12 @@
 ' Stand-in for the Jet OLE DB provider reached through System.Data.OleDb (Mono's OleDb is not
-' implemented and its finalizer ends the process). Compiled into each project that calls it, so
-' these Friend types win over the framework's: OleDbConnection, OleDbDataAdapter, OleDbSchemaGuid
-' (written as OleDb.X or, where a file imports System.Data.OleDb, as X). The connection's Data
+' implemented and its finalizer ends the process). Compiled into each project that calls it under
+' the framework's full names, so these Friend types win over the framework's: OleDbConnection,
+' OleDbDataAdapter, OleDbSchemaGuid (written as System.Data.OleDb.X, OleDb.X or X). The connection's Data
 ' Source is a geodatabase file (one DataSet written as XML with its schema, see stubs/ESRI/GdbFile.cs);
 ' the adapter runs "SELECT cols FROM table [WHERE condition] [ORDER BY cols]" on it, the condition
 ' through DataTable.Select, which reads #date# literals as Jet does; "?" takes the parameters in order.
 
-Namespace OleDb
+Namespace Global.System.Data.OleDb
 
     Friend Class OleDbConnection
         Public Property ConnectionString As String
@@ -185,27 +185,3 @@ Namespace OleDb
     End Class
 
 End Namespace
-
-' The same types under their plain names, for files that import System.Data.OleDb.
-Friend Class OleDbConnection
-    Inherits OleDb.OleDbConnection
-
-    Public Sub New()
-    End Sub
-
-    Public Sub New(ByVal connectionString As String)
-        MyBase.New(connectionString)
-    End Sub
-End Class
-
-Friend Class OleDbDataAdapter
-    Inherits OleDb.OleDbDataAdapter
-
-    Public Sub New(ByVal selectCommandText As String, ByVal selectConnection As OleDb.OleDbConnection)
-        MyBase.New(selectCommandText, selectConnection)
-    End Sub
-End Class
-
-Friend Class OleDbSchemaGuid
-    Inherits OleDb.OleDbSchemaGuid
-End Class
