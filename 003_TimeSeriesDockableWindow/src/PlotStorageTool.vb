@@ -416,12 +416,12 @@ Public NotInheritable Class PlotStorageTool
         NetTS.FeatureID = lFeatureID
 
         'Adding the cumulative net flow object to the list of time series
-        Dim collStorage As New Collection
+        Dim collStorage As Collection = collFeatureTSList
 
-        collFeatureTSList.Add(CumNetTS)
+        collStorage.Add(CumNetTS)
 
-        'Return the list holding the cumulative storage object
-        Return collFeatureTSList
+        'Return the list holding the coupled series, the net flow and the cumulative storage object
+        Return collStorage
 
     End Function
 
