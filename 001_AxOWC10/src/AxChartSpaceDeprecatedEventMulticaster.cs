@@ -1,8 +1,8 @@
 namespace AxOWC10
 {
 	/// <summary>
-	/// Sink for the deprecated chart space's events; it forwards them as AxChartSpaceEventMulticaster
-	/// does, to the AxChartSpaceDeprecated wrapper.
+	/// Sink for the events of the control behind the AxChartSpaceDeprecated wrapper; it raises each
+	/// one on that wrapper.
 	/// </summary>
 	public class AxChartSpaceDeprecatedEventMulticaster : OWC10.IChartEvents
 	{
