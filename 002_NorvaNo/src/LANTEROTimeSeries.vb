@@ -1,4 +1,4 @@
-﻿Imports ESRI.ArcGIS.Geodatabase
+Imports ESRI.ArcGIS.Geodatabase
 Imports System.Data.OleDb
 
 ''' <summary>
