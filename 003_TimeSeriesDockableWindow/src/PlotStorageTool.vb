@@ -416,11 +416,11 @@ Public NotInheritable Class PlotStorageTool
         NetTS.FeatureID = lFeatureID
 
         'Adding the cumulative net flow object to the list of time series
-        Dim collStorage As Collection = collFeatureTSList
+        Dim collStorage As New Collection
 
         collStorage.Add(CumNetTS)
 
-        'Return the list holding the coupled series, the net flow and the cumulative storage object
+        'Return the list holding the cumulative storage object
         Return collStorage
 
     End Function

@@ -183,7 +183,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub Job08_PlotStorageTool_ChartsCoupledSeriesNetAndCumulativeFlowInAFreshChart()
+    Public Sub Job08_PlotStorageTool_ChartsTheCumulativeStorageAloneInAFreshChart()
         Using ext As Extension = Open(), d As New Dialogs
             Dim earlier As PlotASTool = PlotASTool(ext, d, "MonitoringPoint", 1)
             ext.Click(earlier, 100, 100)
@@ -193,11 +193,14 @@ Public Class JobTests
 
             Assert.Empty(d.Messages)
             Assert.Equal(1, ext.Chart.Charts.Count)
-            Dim chart As OWC10.ChChart = ext.Chart.Charts(0)
-            Assert.Equal(New String() {"1 Flow(MP1)", "2 Flow(MP2)", "1 Rainfall(RA20)", "Net Flow", "Cumulative Storage"},
-                         Enumerable.Range(0, chart.SeriesCollection.Count).Select(Function(i) chart.SeriesCollection(i).Caption).ToArray())
-            ' Net flow: 10 - 1 m3/s and the rain on the rain area (1E-6 m/s on 4 km2).
-            Assert.Equal(13.0, CDbl(chart.SeriesCollection(3).Points(0).GetValue(OWC10.ChartDimensionsEnum.chDimYValues)), 6)
+            Dim series As OWC10.ChSeriesCollection = ext.Chart.Charts(0).SeriesCollection
+            Assert.Equal(1, series.Count)
+            Assert.Equal("Cumulative Storage", series(0).Caption)
+            ' Net flow 10 - 1 m3/s plus the rain on the rain area (1E-6 m/s on 4 km2): 22 then 31 m3/s
+            ' on the 2nd and 3rd day, summed over a day each and given in ft3.
+            Dim ft3 As Double = 0.3048 ^ 3
+            Assert.Equal(22 * 86400 / ft3, CDbl(series(0).Points(1).GetValue(OWC10.ChartDimensionsEnum.chDimYValues)), 1)
+            Assert.Equal((22 + 31) * 86400 / ft3, CDbl(series(0).Points(2).GetValue(OWC10.ChartDimensionsEnum.chDimYValues)), 1)
         End Using
     End Sub
 
