@@ -91,6 +91,14 @@ Module TestGdb
         Return t
     End Function
 
+    ''' <summary>Takes a column out of a table of the file.</summary>
+    Public Sub DropColumn(ByVal path As String, ByVal table As String, ByVal column As String)
+        Dim ds As New DataSet
+        ds.ReadXml(path, XmlReadMode.ReadSchema)
+        ds.Tables(table).Columns.Remove(column)
+        ds.WriteXml(path, XmlWriteMode.WriteSchema)
+    End Sub
+
     ''' <summary>The rows of a table as the file holds them now.</summary>
     Public Function ReadTable(ByVal path As String, ByVal table As String) As DataTable
         Dim ds As New DataSet

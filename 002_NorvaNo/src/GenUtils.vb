@@ -88,6 +88,8 @@ Public Module GenUtils
             ADOSeries = GetFeatureADO(sHydroCode, sGeodatabasePath)
             GetHydroIDFromHydroCode = ADOSeries("HydroID")
             Exit Function
+        Finally
+            conn.Close()
         End Try
         ' With no matching row, Rows(0) throws. With several matching rows, the first row's
         ' FeatureID is used.
@@ -144,6 +146,7 @@ Public Module GenUtils
                 End If
             Next
         Next
+        conn.Close()
         If srowCount > 1 Then
             MsgBox("HydroID is not unique")
         Else
@@ -198,6 +201,7 @@ Public Module GenUtils
                 End If
             Next
         Next
+        conn.Close()
         If srowCount > 1 Then
             MsgBox("HydroCode is not unique")
         Else
@@ -274,7 +278,7 @@ Public Module GenUtils
                 ElseIf sParentName = "VolumeLineFlux" Then
                     Return LANTEROTimeSeries.UnitTypeEnum.VolumeLineFlux
                 ElseIf sParentName = "Energy_per_volume" Then
-                    Return LANTEROTimeSeries.UnitTypeEnum.VolumeLineFlux
+                    Return LANTEROTimeSeries.UnitTypeEnum.EnergyPerVolume
                 ElseIf sParentName = "Energy_per_area" Then
                     Return LANTEROTimeSeries.UnitTypeEnum.EnergyPerArea
                 ElseIf sParentName = "Energy_per_length" Then
@@ -339,6 +343,7 @@ Public Module GenUtils
                 End If
             Next
         Next
+        conn.Close()
         If srowCount > 1 Then
             MsgBox("HydroID is not unique")
         Else
@@ -499,16 +504,17 @@ Public Module GenUtils
                     ' lHydroID is a Long, so the where clause holds a bare number.
                     pQueryFilter.WhereClause = cHydroID & " = " & lHydroID
                     counter = pFeatureClass.FeatureCount(pQueryFilter)
-                    ' Exactly one match returns that feature; a count of 2 stops the whole search
-                    ' with Nothing; any other count moves on to the next dataset.
+                    ' Exactly one match returns that feature; a count of 2 or more stops the whole
+                    ' search with Nothing; no match moves on to the next dataset.
                     If counter = 1 Then
                         ' With recycling set to False, each row from the cursor is a separate
                         ' object, so the returned feature stays valid after the cursor is dropped.
                         pCursor = pFeatureClass.Search(pQueryFilter, False)
                         pFeature = pCursor.NextRow()
+                        If System.Runtime.InteropServices.Marshal.IsComObject(pCursor) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(pCursor)
                         GetFeatureArcObjects = pFeature
                         Exit Function
-                    ElseIf counter = 2 Then
+                    ElseIf counter > 1 Then
                         Return Nothing
                     End If
                 End If
@@ -530,9 +536,10 @@ Public Module GenUtils
                                     If counter = 1 Then
                                         pCursor = pFeatureClass.Search(pQueryFilter, False)
                                         pFeature = pCursor.NextRow()
+                                        If System.Runtime.InteropServices.Marshal.IsComObject(pCursor) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(pCursor)
                                         GetFeatureArcObjects = pFeature
                                         Exit Function
-                                    ElseIf counter = 2 Then
+                                    ElseIf counter > 1 Then
                                         Return Nothing
                                     End If
                                 End If
@@ -592,9 +599,10 @@ Public Module GenUtils
                     If counter = 1 Then
                         pCursor = pFeatureClass.Search(pQueryFilter, False)
                         pFeature = pCursor.NextRow()
+                        If System.Runtime.InteropServices.Marshal.IsComObject(pCursor) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(pCursor)
                         GetFeatureArcObjects = pFeature
                         Exit Function
-                    ElseIf counter = 2 Then
+                    ElseIf counter > 1 Then
                         Return Nothing
                     End If
                 End If
@@ -607,16 +615,17 @@ Public Module GenUtils
                         Try
                             If pSubset.Type = esriDatasetType.esriDTFeatureClass Then
                                 pFeatureClass = pSubset
-                                If Not pFeatureClass.Fields.FindField("HydroID") = -1 Then
+                                If Not pFeatureClass.Fields.FindField(cHydroCode) = -1 Then
                                     pQueryFilter = New QueryFilter
                                     pQueryFilter.WhereClause = cHydroCode & " = '" & If(sHydroCode, String.Empty).Replace("'", "''") & "'"
                                     counter = pFeatureClass.FeatureCount(pQueryFilter)
                                     If counter = 1 Then
                                         pCursor = pFeatureClass.Search(pQueryFilter, False)
                                         pFeature = pCursor.NextRow()
+                                        If System.Runtime.InteropServices.Marshal.IsComObject(pCursor) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(pCursor)
                                         GetFeatureArcObjects = pFeature
                                         Exit Function
-                                    ElseIf counter = 2 Then
+                                    ElseIf counter > 1 Then
                                         Return Nothing
                                     End If
                                 End If

@@ -37,7 +37,7 @@ Public Class LANTEROTimeSeries
         Day = 4
         Week = 5
         Month = 6
-        Year = 6
+        Year = 8
         Other = 7
     End Enum
     ''' <summary>
@@ -86,7 +86,7 @@ Public Class LANTEROTimeSeries
         VolumeFlowrate = 13
         VolumeAreaFlux = 14
         VolumeLineFlux = 15
-        EnergyPerVolume = 15
+        EnergyPerVolume = 21
         EnergyPerArea = 16
         EnergyPerLength = 17
         Power = 18
@@ -477,25 +477,24 @@ Public Class LANTEROTimeSeries
         'get count of rows/categories for the TS object
         strSELECT = "SELECT TSValue, TSDateTime FROM " & _
         sTimeSeriesTable & " WHERE TSTypeID = " & lTSTypeID & _
-        " AND FeatureID = " & lFeatureID & " AND (TSDateTime >= #" & _
-        dStartDate & "# AND TSDateTime <= #" & dEndDate & "#)" & _
+        " AND FeatureID = " & lFeatureID & " AND (TSDateTime >= ? AND TSDateTime <= ?)" & _
         " ORDER BY TSDateTime"
         objdatarowTSTypeInfo = New System.Data.OleDb.OleDbDataAdapter(CType(strSELECT, String), objAccessOLEDBconnection)
+        ' The dates are bound as parameters, so the regional date format does not change the range.
+        objdatarowTSTypeInfo.SelectCommand.Parameters.AddWithValue("StartDate", dStartDate)
+        objdatarowTSTypeInfo.SelectCommand.Parameters.AddWithValue("EndDate", dEndDate)
 
-
-        'No need for parameterized queries (ADO.NET command objects) because
-        'a) not susceptible to sql injection attacks (not user specified values)
-        'b) require this variable as a data type operable as the "control source" 
-        '   property of controls on the chartspace.  For this purpose, these variables
-        '   must be of type Object
 
         'set dataset
         objdatasetTSTypeInfo = New System.Data.DataSet
         objdatasetTSTypeInfo.Clear()
 
         'fill dataset
-        objdatarowTSTypeInfo.Fill(objdatasetTSTypeInfo)
-        objAccessOLEDBconnection.Close()
+        Try
+            objdatarowTSTypeInfo.Fill(objdatasetTSTypeInfo)
+        Finally
+            objAccessOLEDBconnection.Close()
+        End Try
 
         'set temp datatable from dataset
         Dim objtabletemp As DataTable
@@ -620,6 +619,9 @@ Public Class LANTEROTimeSeries
                     ' with AddMonths instead.
                     myTimeSpan = New TimeSpan(0)
                     myTimeInterval = "Months"
+                Case TSIntervalEnum.Year
+                    myTimeSpan = New TimeSpan(0)
+                    myTimeInterval = "Years"
                 Case TSIntervalEnum.Other
                     Err.Raise(-999, "Unable to rescale a ts object with TSInterval = Other.")
                 Case Else
@@ -775,6 +777,10 @@ Public Class LANTEROTimeSeries
                     Case DataTypeEnum.Minimum
                         Array.Sort(objectSubValues)
                         NewTSValues(CInt(z)) = CType(objectSubValues(0), Double)
+
+                    Case DataTypeEnum.Incremental
+                        ' The increments of a bin add up: 2, 4 and 9 give 15.
+                        NewTSValues(CInt(z)) = top
 
                 End Select
 
@@ -962,6 +968,7 @@ Public Class LANTEROTimeSeries
         ' garbage collection.
         If System.Runtime.InteropServices.Marshal.IsComObject(TSTypeInfo) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(TSTypeInfo)
         If System.Runtime.InteropServices.Marshal.IsComObject(lastTSValue) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(lastTSValue)
+        If System.Runtime.InteropServices.Marshal.IsComObject(lastTSTypeInfo) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(lastTSTypeInfo)
         lastTSValue = Nothing
         TSTypeInfo = Nothing
 
@@ -1582,6 +1589,21 @@ Public Class LANTEROTimeSeries
 
                 Next
 
+            Case TSIntervalEnum.Year
+
+                For j = 0 To objectNewValues.GetLength(0) - 1
+
+                    NewValues(Counter) = objectNewValues(j)
+                    NewValues(Counter + 1) = objectNewValues(j)
+                    NewDates(Counter) = objectNewDates(j)
+
+                    StartDate = CType(objectNewDates(j), System.DateTime)
+                    NewDates(Counter + 1) = StartDate.AddYears(CInt(TSIntervalUnit))
+
+                    Counter += 2
+
+                Next
+
             Case TSIntervalEnum.Other
 
         End Select
@@ -1707,8 +1729,11 @@ Public Class LANTEROTimeSeries
         objdatasetTSTypeInfo.Clear()
 
         'fill dataset
-        objdatarowTSTypeInfo.Fill(objdatasetTSTypeInfo)
-        objAccessOLEDBconnection.Close()
+        Try
+            objdatarowTSTypeInfo.Fill(objdatasetTSTypeInfo)
+        Finally
+            objAccessOLEDBconnection.Close()
+        End Try
 
 
         'declare counters

@@ -63,7 +63,7 @@ Module UnitConversions
             UnitConversion = ConvertSameTypeUnits(TS.Units, ToUnits)
             ' These two values are the lookup failure codes from ConvertSameTypeUnits.
             If UnitConversion = -999 Or UnitConversion = -888 Then
-                Err.Raise(0, , ToUnits & " undefined in conversions.xml", MsgBoxStyle.Exclamation)
+                Err.Raise(-1, , ToUnits & " undefined in conversions.xml", MsgBoxStyle.Exclamation)
             End If
             InTSConv = TS.CloneTS
             InTSConv.Units = ToUnits
@@ -120,10 +120,10 @@ Module UnitConversions
         Temp = ConvertSameTypeUnits(InTS.Units, "W/m2")
         Y = ConvertSameTypeUnits("kg/(m2 s)", ToUnits)
         If Y = -999 Or Y = -888 Then
-            Err.Raise(0, , ToUnits & " undefined in conversions.xml", MsgBoxStyle.Exclamation)
+            Err.Raise(-1, , ToUnits & " undefined in conversions.xml", MsgBoxStyle.Exclamation)
         End If
         If Temp = -999 Or Temp = -888 Then
-            Err.Raise(0, , InTS.Units & " undefined in conversions.xml", MsgBoxStyle.Exclamation)
+            Err.Raise(-1, , InTS.Units & " undefined in conversions.xml", MsgBoxStyle.Exclamation)
         End If
 
 
@@ -150,10 +150,10 @@ Module UnitConversions
         'multiplying model units kg/(m2 s) to kg/s*m2 
         Y = ConvertSameTypeUnits("W/m2", ToUnits)
         If Y = -999 Or Y = -888 Then
-            Err.Raise(0, , ToUnits & " undefined in conversions.xml", MsgBoxStyle.Exclamation)
+            Err.Raise(-1, , ToUnits & " undefined in conversions.xml", MsgBoxStyle.Exclamation)
         End If
         If Temp = -999 Or Temp = -888 Then
-            Err.Raise(0, , InTS.Units & " undefined in conversions.xml", MsgBoxStyle.Exclamation)
+            Err.Raise(-1, , InTS.Units & " undefined in conversions.xml", MsgBoxStyle.Exclamation)
         End If
         ' This is the inverse of EnergyAreaFluxToMassAreaFlux: 1 kg/(m2 s) becomes 2,500,000 W/m2
         ' before scaling to ToUnits.
@@ -180,10 +180,10 @@ Module UnitConversions
         'multiplying model units kg/(m2 s) to kg/s*m2 
         Y = ConvertSameTypeUnits("m/s", ToUnits)
         If Y = -999 Or Y = -888 Then
-            Err.Raise(0, , ToUnits & " undefined in conversions.xml", MsgBoxStyle.Exclamation)
+            Err.Raise(-1, , ToUnits & " undefined in conversions.xml", MsgBoxStyle.Exclamation)
         End If
         If Temp = -999 Or Temp = -888 Then
-            Err.Raise(0, , InTS.Units & " undefined in conversions.xml", MsgBoxStyle.Exclamation)
+            Err.Raise(-1, , InTS.Units & " undefined in conversions.xml", MsgBoxStyle.Exclamation)
         End If
         ' kg/(m2 s) is divided by 1000 kg per m3 to give m/s. For example, 1 kg/(m2 s) becomes
         ' 0.001 m/s.
@@ -438,11 +438,11 @@ Module UnitConversions
         End If
 
         If ToME = -999 Or ToME = -888 Then
-            Err.Raise(0, , ToUnits & " undefined in conversions.xml", MsgBoxStyle.Exclamation)
+            Err.Raise(-1, , ToUnits & " undefined in conversions.xml", MsgBoxStyle.Exclamation)
         End If
 
         If FromME = -999 Or FromME = -888 Then
-            Err.Raise(0, , InTS.Units & " undefined in conversions.xml", MsgBoxStyle.Exclamation)
+            Err.Raise(-1, , InTS.Units & " undefined in conversions.xml", MsgBoxStyle.Exclamation)
         End If
         'calculate Total Area of all features
         areaT = InTS.Shape
@@ -501,8 +501,8 @@ Module UnitConversions
                     "should exist in the folder where ArcHydroTSWindow was " & _
                     "installed.  The file is critical to this application functioning" & _
                     " correctly. Please reinstall the ArcHydroTSWindow to correct the problem.")
-            ' The function then returns 0. The integration routines treat 0 as "this pair does not
-            ' apply", and the same-family branch of ConvertTSUnits multiplies by it.
+            ' -999 is the lookup failure code, so callers raise an error instead of scaling by 0.
+            ConvertSameTypeUnits = -999
             Exit Function
         End Try
 
@@ -518,13 +518,13 @@ Module UnitConversions
         For strTempLook = 0 To myXmlNodeList.Count - 1
             'look for the fromUnit
             If myXmlNodeList(strTempLook).InnerText = FromUnit Then
-                ' CDbl reads the factor text using the current culture's number format.
-                outMultiply = CDbl(myXmlNodeList(strTempLook).ParentNode.Item("factor").InnerText)
+                ' The factor text is read in the XML number format, whatever the regional settings.
+                outMultiply = XmlConvert.ToDouble(myXmlNodeList(strTempLook).ParentNode.Item("factor").InnerText)
                 boolFound = True
                 fromUnitType = myXmlNodeList(strTempLook).ParentNode.ParentNode.Name
             End If
             If myXmlNodeList(strTempLook).InnerText = ToUnit Then
-                toMultiply = CDbl(myXmlNodeList(strTempLook).ParentNode.Item("factor").InnerText)
+                toMultiply = XmlConvert.ToDouble(myXmlNodeList(strTempLook).ParentNode.Item("factor").InnerText)
                 toFound = True
                 toUnitType = myXmlNodeList(strTempLook).ParentNode.ParentNode.Name
             End If
@@ -580,6 +580,8 @@ Module UnitConversions
             Case LANTEROTimeSeries.TSIntervalEnum.Month
                 ' A month is 3.15576e7 seconds divided by 12, which is 2,629,800 s (30.4375 days).
                 ToSeconds = 3.15576 * 10 ^ 7 / 12 * TSIntervalUnit
+            Case LANTEROTimeSeries.TSIntervalEnum.Year
+                ToSeconds = 3.15576 * 10 ^ 7 * TSIntervalUnit
             Case Else
                 ' Interval types not listed above return -1.
                 ToSeconds = -1

@@ -43,9 +43,9 @@ Public Class JobTests
     End Sub
 
     ' Job 15: rescaling daily values to weeks gives one value per week, the last (here the only) week
-    ' included.
+    ' included; increments add up; years are a scale of their own.
     <Fact>
-    Public Sub Job15_RescaleTimeGivesAverageMaximumMinimumPerWeek()
+    Public Sub Job15_RescaleTimeGivesAverageMaximumMinimumAndSumPerWeek()
         Dim ts As LANTEROTimeSeries = Flow(1)
         Dim week As LANTEROTimeSeries.TSIntervalEnum = LANTEROTimeSeries.TSIntervalEnum.Week
 
@@ -56,6 +56,10 @@ Public Class JobTests
         Assert.Equal(week, average.TSIntervalType)
         Assert.Equal(New Double() {50}, CType(ts.RescaleTime(week, 1, LANTEROTimeSeries.DataTypeEnum.Maximum).TSValues, Double()))
         Assert.Equal(New Double() {10}, CType(ts.RescaleTime(week, 1, LANTEROTimeSeries.DataTypeEnum.Minimum).TSValues, Double()))
+        Assert.Equal(New Double() {150}, CType(ts.RescaleTime(week, 1, LANTEROTimeSeries.DataTypeEnum.Incremental).TSValues, Double()))
+        Dim yearly As LANTEROTimeSeries = ts.RescaleTime(LANTEROTimeSeries.TSIntervalEnum.Year, 1, LANTEROTimeSeries.DataTypeEnum.Average)
+        Assert.Equal(LANTEROTimeSeries.TSIntervalEnum.Year, yearly.TSIntervalType)
+        Assert.NotEqual(LANTEROTimeSeries.TSIntervalEnum.Month, yearly.TSIntervalType)
     End Sub
 
     ' Job 15: a series written to the geodatabase gets its own TSType row and is read back.
@@ -131,6 +135,7 @@ Public Class JobTests
 
         Assert.Equal(604800.0, UnitConversions.ToSeconds(LANTEROTimeSeries.TSIntervalEnum.Week, 1))
         Assert.Equal(900.0, UnitConversions.ToSeconds(LANTEROTimeSeries.TSIntervalEnum.Minute, 15))
+        Assert.Equal(31557600.0, UnitConversions.ToSeconds(LANTEROTimeSeries.TSIntervalEnum.Year, 1))
     End Sub
 
     ' Job 17: series are added and subtracted on the base series' dates that all of them hold.
@@ -163,6 +168,9 @@ Public Class JobTests
         Assert.Equal(2, mp2.Value(mp2.Fields.FindField("HydroID")))
         Assert.Equal("MonitoringPoint", CType(GenUtils.GetFeatureClassArcObjects(gdb, "MonitoringPoint"), ESRI.ArcGIS.Geodatabase.IDataset).Name)
         Assert.Equal(#1/1/2000 4:00:00 AM#, GenUtils.IncreaseDateByInterval(#1/1/2000#, 13))
+        ' A class of the feature dataset is searched by HydroCode when it has that field, HydroID or not.
+        TestGdb.DropColumn(gdb, "RainArea", "HydroID")
+        Assert.NotNull(GenUtils.GetFeatureArcObjects(gdb, "RA20"))
         Assert.Empty(MessageBoxes.Texts())
     End Sub
 
@@ -181,7 +189,8 @@ Public Class JobTests
             range.TS = ts
             range.Show()
             range.dtpStartDate.Value = #1/2/2000#
-            range.dtpEndDate.Value = #1/4/2000#
+            range.dtpEndDate.Value = #1/4/2000 3:00:00 PM#
+            Assert.Equal("01/04/2000 15:00", range.dtpEndDate.Text)
             range.btnOK.PerformClick()
             Assert.False(range.Visible)
             Assert.Equal(DialogResult.OK, range.DialogResult)

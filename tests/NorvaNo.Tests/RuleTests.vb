@@ -24,6 +24,8 @@ Public Class RuleTests
     Public Sub UnitTypeComesFromTheFamilyInConversionsXml()
         Assert.Equal(LANTEROTimeSeries.UnitTypeEnum.KG_M2, GenUtils.GetUnitType("kg/(m2 s)"))
         Assert.Equal(LANTEROTimeSeries.UnitTypeEnum.ACRE_FEET, GenUtils.GetUnitType("acreft"))
+        Assert.Equal(LANTEROTimeSeries.UnitTypeEnum.EnergyPerVolume, GenUtils.GetUnitType("J/m3"))
+        Assert.NotEqual(LANTEROTimeSeries.UnitTypeEnum.VolumeLineFlux, GenUtils.GetUnitType("J/m3"))
         Assert.Empty(MessageBoxes.Texts())
 
         Assert.Equal(LANTEROTimeSeries.UnitTypeEnum.UNKNOWN, GenUtils.GetUnitType("furlong"))
@@ -47,6 +49,20 @@ Public Class RuleTests
         Dim mass As LANTEROTimeSeries = sediment.ChangeUnits("kg")
 
         Assert.Equal(New Double() {0, 2 * 86400, 4 * 86400, 6 * 86400}, Values(mass))
+    End Sub
+
+    <Fact>
+    Public Sub RegionalSettingsChangeNeitherTheRangeReadNorTheConversion()
+        Dim saved As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
+        Try
+            Dim ts As New LANTEROTimeSeries(1, 1, gdb, "TimeSeries", "TSType", #1/2/2000#, #1/4/2000#)
+
+            Assert.Equal(New Double() {20, 30, 40}, Values(ts))
+            Assert.Equal(20 / 0.028316846592, Values(ts.ChangeUnits("cfs"))(0), 9)
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = saved
+        End Try
     End Sub
 
     <Fact>
