@@ -67,8 +67,13 @@ Imports ESRI.ArcGIS.Utility.CATIDs
     Public Sub OnDestroy() Implements IDockableWindowDef.OnDestroy
 
         Try
-            ' Releases the COM references taken in OnCreate and OnNewOpenDoc. Any failure is shown
-            ' in a message box rather than thrown back to the host.
+            ' Unhooks the handlers, then releases the COM references taken in OnCreate and
+            ' OnNewOpenDoc. Any failure is shown in a message box rather than thrown back to the host.
+            RemoveHandler DirectCast(m_mxDocument, IDocumentEvents_Event).NewDocument, DNewDocE
+            RemoveHandler DirectCast(m_mxDocument, IDocumentEvents_Event).OpenDocument, DOpenDocE
+            RemoveHandler DirectCast(m_mxDocument, IDocumentEvents_Event).MapsChanged, DMapsChangedE
+            RemoveHandler DirectCast(m_map, IActiveViewEvents_Event).SelectionChanged, DSelChangedE
+            RemoveHandler DirectCast(m_pageLayout, IActiveViewEvents_Event).FocusMapChanged, DFocusMapChangedE
             System.Runtime.InteropServices.Marshal.ReleaseComObject(m_map)
             System.Runtime.InteropServices.Marshal.ReleaseComObject(m_pageLayout)
             System.Runtime.InteropServices.Marshal.ReleaseComObject(m_mxDocument)
@@ -89,19 +94,26 @@ Imports ESRI.ArcGIS.Utility.CATIDs
 
     Private Sub OnNewOpenDoc()
 
-        ' Reference comparisons: handlers are attached only when the document, map or layout
-        ' object differs, so repeat events on the same object add no duplicate handlers.
+        ' Reference comparisons: handlers are moved only when the document, map or layout object
+        ' differs, so repeat events on the same object add no duplicate handlers.
         If m_mxDocument IsNot m_app.Document Then
+            RemoveHandler DirectCast(m_mxDocument, IDocumentEvents_Event).NewDocument, DNewDocE
+            RemoveHandler DirectCast(m_mxDocument, IDocumentEvents_Event).OpenDocument, DOpenDocE
+            RemoveHandler DirectCast(m_mxDocument, IDocumentEvents_Event).MapsChanged, DMapsChangedE
             m_mxDocument = m_app.Document
+            m_mxDoc = m_mxDocument
+            g_pMxDocument = m_mxDoc
             AddHandler DirectCast(m_mxDocument, IDocumentEvents_Event).NewDocument, DNewDocE
             AddHandler DirectCast(m_mxDocument, IDocumentEvents_Event).OpenDocument, DOpenDocE
             AddHandler DirectCast(m_mxDocument, IDocumentEvents_Event).MapsChanged, DMapsChangedE
         End If
         If m_map IsNot m_mxDoc.FocusMap Then
+            RemoveHandler DirectCast(m_map, IActiveViewEvents_Event).SelectionChanged, DSelChangedE
             m_map = m_mxDoc.FocusMap
             AddHandler DirectCast(m_map, IActiveViewEvents_Event).SelectionChanged, DSelChangedE
         End If
         If m_pageLayout IsNot m_mxDoc.PageLayout Then
+            RemoveHandler DirectCast(m_pageLayout, IActiveViewEvents_Event).FocusMapChanged, DFocusMapChangedE
             m_pageLayout = m_mxDoc.PageLayout
             AddHandler DirectCast(m_pageLayout, IActiveViewEvents_Event).FocusMapChanged, DFocusMapChangedE
         End If
@@ -113,8 +125,9 @@ Imports ESRI.ArcGIS.Utility.CATIDs
 
     Private Sub OnMapsChanged()
 
-        ' A maps change can replace the focus map; hook selection events on each new map once.
+        ' A maps change can replace the focus map; selection events move to the new map.
         If m_map IsNot m_mxDoc.FocusMap Then
+            RemoveHandler DirectCast(m_map, IActiveViewEvents_Event).SelectionChanged, DSelChangedE
             m_map = m_mxDoc.FocusMap
             AddHandler DirectCast(m_map, IActiveViewEvents_Event).SelectionChanged, DSelChangedE
         End If

@@ -691,9 +691,9 @@ Public Class DockWinForm
                         objSeries = objChart.SeriesCollection.NewSeries
                         With objSeries
                             ' After the loop, j equals Points.Count, so 10 points give the
-                            ' reference R2 to R12 in the series' column.
-                            .XValues = "=Sheet1!R2C" & optCol & ":R" & j + 2 & "C" & optCol
-                            .Values = "=Sheet1!R2C" & dblValueCol & ":R" & j + 2 & "C" & dblValueCol
+                            ' reference R2 to R11 in the series' column.
+                            .XValues = "=Sheet1!R2C" & optCol & ":R" & j + 1 & "C" & optCol
+                            .Values = "=Sheet1!R2C" & dblValueCol & ":R" & j + 1 & "C" & dblValueCol
                             .Name = pSeries.Caption
                             objBorder = .Border
                             objBorder.LineStyle = Excel.XlLineStyle.xlLineStyleNone
@@ -713,8 +713,8 @@ Public Class DockWinForm
 
                         objSeries = objChart.SeriesCollection.NewSeries
                         With objSeries
-                            .XValues = "=Sheet1!R2C" & optCol & ":R" & j + 2 & "C" & optCol
-                            .Values = "=Sheet1!R2C" & dblValueCol & ":R" & j + 2 & "C" & dblValueCol
+                            .XValues = "=Sheet1!R2C" & optCol & ":R" & j + 1 & "C" & optCol
+                            .Values = "=Sheet1!R2C" & dblValueCol & ":R" & j + 1 & "C" & dblValueCol
                             .Name = pSeries.Caption
                             objBorder = .Border
                             objBorder.LineStyle = Excel.XlLineStyle.xlLineStyleNone
@@ -732,8 +732,8 @@ Public Class DockWinForm
 
                         objSeries = objChart.SeriesCollection.NewSeries
                         With objSeries
-                            .XValues = "=Sheet1!R2C" & optCol & ":R" & j + 2 & "C" & optCol
-                            .Values = "=Sheet1!R2C" & dblValueCol & ":R" & j + 2 & "C" & dblValueCol
+                            .XValues = "=Sheet1!R2C" & optCol & ":R" & j + 1 & "C" & optCol
+                            .Values = "=Sheet1!R2C" & dblValueCol & ":R" & j + 1 & "C" & dblValueCol
                             .Name = pSeries.Caption
                             objBorder = .Border
                             objBorder.LineStyle = Excel.XlLineStyle.xlLineStyleNone
@@ -857,7 +857,7 @@ Public Class DockWinForm
                             ' A Nothing result means the conversion failed, and nothing is added.
                             If pNewTS Is Nothing Then
                                 MsgBox("Unable to perform unit conversion. " & Err.Description)
-                                Return
+                                Exit Try
                             End If
 
                             ' A converted series whose UID is already in the collection is not
@@ -869,7 +869,7 @@ Public Class DockWinForm
                             End If
                         Catch ex As Exception
                             MsgBox("Unable to perform unit conversion. " & Err.Description)
-                            Return
+                            Exit Try
                         End Try
                     End If
             End Select

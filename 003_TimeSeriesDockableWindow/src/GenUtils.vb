@@ -167,6 +167,8 @@ Public Module GenUtils
             ' Any database error gives vbNullString, so the caller sees the same result as when
             ' nothing was found.
             Return vbNullString
+        Finally
+            MyConnection.Close()
         End Try
 
     End Function
@@ -352,7 +354,7 @@ Public Module GenUtils
                         pFeat = pCursor.NextRow
                         FindFeature = pFeat
                         Exit Function
-                    ElseIf v = 2 Then
+                    ElseIf v > 1 Then
                         FindFeature = Nothing
                         Exit Function
                     End If
@@ -375,7 +377,7 @@ Public Module GenUtils
                                         pFeat = pCursor.NextRow
                                         FindFeature = pFeat
                                         Exit Function
-                                    ElseIf v = 2 Then
+                                    ElseIf v > 1 Then
                                         FindFeature = Nothing
                                         Exit Function
                                     End If
@@ -545,6 +547,7 @@ Public Module GenUtils
             End If
         Next
 
+        If pFeatureCursor Is Nothing Then Return Nothing
         pFeature = pFeatureCursor.NextFeature
 
         If Not pFeature Is Nothing Then
@@ -602,6 +605,7 @@ Public Module GenUtils
             End If
         Next
 
+        If pFeatureCursor Is Nothing Then Return Nothing
         pFeature = pFeatureCursor.NextFeature
 
         If Not pFeature Is Nothing Then
@@ -692,7 +696,7 @@ Public Module GenUtils
                         pFeat = pCursor.NextRow
                         FindFeature = pFeat
                         Exit Function
-                    ElseIf v = 2 Then
+                    ElseIf v > 1 Then
                         FindFeature = Nothing
                         Exit Function
                     End If
@@ -706,7 +710,7 @@ Public Module GenUtils
                         Try
                             If pDSSub.Type = esriDatasetType.esriDTFeatureClass Then
                                 pFC = pDSSub
-                                If pFC.Fields.FindField("HydroID") <> -1 Then
+                                If pFC.Fields.FindField("HydroCode") <> -1 Then
                                     pQF = New QueryFilter
                                     pQF.WhereClause = "HydroCode = '" & Replace(sHydroCode, "'", "''") & "'"
                                     v = pFC.FeatureCount(pQF)
@@ -715,7 +719,7 @@ Public Module GenUtils
                                         pFeat = pCursor.NextRow
                                         FindFeature = pFeat
                                         Exit Function
-                                    ElseIf v = 2 Then
+                                    ElseIf v > 1 Then
                                         FindFeature = Nothing
                                         Exit Function
                                     End If

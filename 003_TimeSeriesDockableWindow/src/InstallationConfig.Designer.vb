@@ -36,6 +36,7 @@ Imports System.Runtime.InteropServices
             End If
         Catch ex As Exception
             MsgBox(ex.Message, vbOKOnly + vbExclamation, "Error during installation")
+            Throw
         End Try
     End Sub
 

@@ -55,7 +55,7 @@ Public NotInheritable Class OpenDockWinCmd2
         End Try
         m_cursor = Nothing
         m_category = "Plot"
-        m_caption = "Shows Plot Window"
+        m_caption = "Shows Table Window"
         m_message = "Shows/hides the plot window"
         m_name = m_category & "_" & m_caption 'unique id, non-localizable (e.g. "MyCategory_ArcMapCommand")
 

@@ -224,6 +224,7 @@ Public NotInheritable Class PlotASTool
                 ' A series with no rows is reported, and nothing is added to the chart.
                 If myTimeSeries Is Nothing Or myTimeSeries.TSValues.GetLength(0) = 0 Then
                     MsgBox("Feature has no time series.")
+                    g_pApplication.StatusBar.Message(0) = Nothing
                     Exit Sub
                 End If
 
@@ -246,6 +247,7 @@ Public NotInheritable Class PlotASTool
         Catch ex As Exception
             ' Any failure while plotting is shown as a message and not passed on.
             MsgBox(Err.Description)
+            If Not g_pApplication Is Nothing Then g_pApplication.StatusBar.Message(0) = Nothing
         End Try
 
     End Sub
@@ -293,7 +295,7 @@ Public NotInheritable Class PlotASTool
             ' Restores the previous layer choice only if that layer is still in the list.
             If m_LayerName <> "" Then
                 Dim inx As Long = plotForm.cmbLayers.Items.IndexOf(m_LayerName)
-                If inx <> -1 Then plotForm.cmbLayers.SelectedText = m_LayerName
+                If inx <> -1 Then plotForm.cmbLayers.SelectedIndex = CInt(inx)
             End If
 
             ' The Map setter fills the TS type list, so it comes before the remembered type is selected.
@@ -319,6 +321,7 @@ Public NotInheritable Class PlotASTool
             ' Modal: the call returns only after the dialog closes. Values set there are used from
             ' the next click on.
             plotForm.ShowDialog()
+            plotForm.Dispose()
         End If
     End Sub
 

@@ -675,7 +675,7 @@ Public NotInheritable Class PlotFluxesTool
         pRow = ipCursor.NextRow
         Dim bFirst As Boolean = True
         While pRow IsNot Nothing
-            If Not pRow.Value(0) Is Nothing Then
+            If Not pRow.Value(0) Is Nothing And Not IsDBNull(pRow.Value(0)) Then
                 If bFirst = False Then
                     sWhereCondition2 = sWhereCondition2 & " OR HydroID = " & pRow.Value(0)
                 Else
@@ -689,8 +689,9 @@ Public NotInheritable Class PlotFluxesTool
             End If
             pRow = ipCursor.NextRow
         End While
+        If IsComObject(ipCursor) Then ReleaseComObject(ipCursor)
         For i = 0 To ipMap.LayerCount - 1
-            If Not m_LayerName = ipMap.Layer(i).Name Then
+            If Not m_LayerName = ipMap.Layer(i).Name And TypeOf ipMap.Layer(i) Is IFeatureLayerDefinition Then
                 ipFeatureLayerDefinition = CType(ipMap.Layer(i), IFeatureLayerDefinition)
                 'set defnquery to the related features
                 ipFeatureLayerDefinition.DefinitionExpression = sWhereCondition2
@@ -759,6 +760,7 @@ Public NotInheritable Class PlotFluxesTool
         ipCursor = ipTable.Search(ipQueryFilter, False)
         ipRow = ipCursor.NextRow
         If ipRow Is Nothing Then
+            If IsComObject(ipCursor) Then ReleaseComObject(ipCursor)
             Return New Collection
         End If
         ' Field indexes are looked up once from the first row and reused for every later row of
@@ -779,6 +781,7 @@ Public NotInheritable Class PlotFluxesTool
             TSCollection.Add(TS.Clone)
             ipRow = ipCursor.NextRow
         Loop
+        If IsComObject(ipCursor) Then ReleaseComObject(ipCursor)
 
         Return TSCollection
 
@@ -1118,7 +1121,7 @@ Public NotInheritable Class PlotFluxesTool
             lIndex = oTool.cmbLayers.Items.IndexOf(m_LayerName)
             ' A remembered layer is preselected only if it is still in the map.
             If Not lIndex = -1 Then
-                oTool.cmbLayers.SelectedText = m_LayerName
+                oTool.cmbLayers.SelectedIndex = CInt(lIndex)
             End If
         End If
 
@@ -1126,6 +1129,7 @@ Public NotInheritable Class PlotFluxesTool
 
         ' ShowDialog is modal, so OnClick returns only after the setup dialog closes.
         oTool.ShowDialog()
+        oTool.Dispose()
 
     End Sub
 
@@ -1138,10 +1142,11 @@ Public NotInheritable Class PlotFluxesTool
             pMap = g_pMxDocument.FocusMap
 
             For i = 0 To pMap.LayerCount - 1
+                If Not TypeOf pMap.Layer(i) Is IFeatureLayerDefinition Then Continue For
                 pLayer = pMap.Layer(i)
                 ipFeatureLayerDefinition = CType(pLayer, IFeatureLayerDefinition)
-                ' Every layer's definition expression becomes empty, including any set outside
-                ' this tool.
+                ' Every feature layer's definition expression becomes empty, including any set
+                ' outside this tool.
                 ipFeatureLayerDefinition.DefinitionExpression = ""
             Next
             g_pMxDocument.ActiveView.Refresh()

@@ -128,7 +128,7 @@ Public NotInheritable Class PlotRSTool
             'Translate clicked point to the map coordinate
             pMap = m_mxDoc.FocusMap
             With CType(m_pApp, IMxApplication)
-                Dim pPoint As IPoint = .Display.DisplayTransformation.ToMapPoint(X, Y)
+                Dim pPoint As IPoint = getFocusDisplay().DisplayTransformation.ToMapPoint(X, Y)
                 ' The first layer of the focus map must be a feature layer whose features are
                 ' raster catalog items. Any other layer makes a cast fail, and the handler below
                 ' reports it.
@@ -154,6 +154,7 @@ Public NotInheritable Class PlotRSTool
                     End If
                     pRasterCatItem = fCursor.NextFeature
                 Loop
+                If Marshal.IsComObject(fCursor) Then Marshal.ReleaseComObject(fCursor)
             End With
         Catch ex As Exception
             ' Any failure stops the loop, so the remaining datasets are not read for this click.

@@ -135,6 +135,9 @@ Public NotInheritable Class PlotStorageTool
                         pActiveView.FocusMap = pMap
                     End If
                 End If
+            Else
+                ptLL = getFocusDisplay().DisplayTransformation.ToMapPoint(X, Y)
+                pMap = m_mxDoc.FocusMap
             End If
 
             ' Set up an identify event
@@ -202,6 +205,7 @@ Public NotInheritable Class PlotStorageTool
                 Dim iCounter As Integer
                 Dim FTSStorage As Collection
                 FTSStorage = GetStorage(lFeatureID, pFeatureLayer.FeatureClass.FeatureDataset.Workspace.PathName)
+                If FTSStorage Is Nothing Then Exit Sub
 
 
                 'Chart add, plotting, legend and other formatting
@@ -332,10 +336,13 @@ Public NotInheritable Class PlotStorageTool
 
         Dim dataset As New System.Data.DataSet
         dataset.Clear()
-        oleDBDACoupler.Fill(dataset)
         ' The adapter has copied the rows into the dataset, so the connection can close before the
         ' loop reads them.
-        oleDBCoupler.Close()
+        Try
+            oleDBDACoupler.Fill(dataset)
+        Finally
+            oleDBCoupler.Close()
+        End Try
 
 
         'Loop over all records in the coupling table for this identified feature
@@ -373,6 +380,8 @@ Public NotInheritable Class PlotStorageTool
                 Exit For
             End If
         Next
+        ' Without a Direction 1 record there is no series to start from, and nothing is plotted.
+        If TSOp Is Nothing Then Return Nothing
 
         'Additions and subtractions of s-flow objects with direction attributes, one 
         'object at a time, and substitute missing records with daily average values in tsop.binaryOp.

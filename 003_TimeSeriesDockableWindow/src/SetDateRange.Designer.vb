@@ -56,7 +56,7 @@ Partial Class SetDateRange
         '
         'dtpEndDate
         '
-        Me.dtpEndDate.CustomFormat = "MM/dd/yyyy hh:mm"
+        Me.dtpEndDate.CustomFormat = "MM/dd/yyyy HH:mm"
         Me.dtpEndDate.Format = System.Windows.Forms.DateTimePickerFormat.Custom
         Me.dtpEndDate.Location = New System.Drawing.Point(16, 88)
         Me.dtpEndDate.Name = "dtpEndDate"
@@ -65,7 +65,7 @@ Partial Class SetDateRange
         '
         'dtpStartDate
         '
-        Me.dtpStartDate.CustomFormat = "MM/dd/yyyy hh:mm"
+        Me.dtpStartDate.CustomFormat = "MM/dd/yyyy HH:mm"
         Me.dtpStartDate.Format = System.Windows.Forms.DateTimePickerFormat.Custom
         Me.dtpStartDate.Location = New System.Drawing.Point(16, 32)
         Me.dtpStartDate.Name = "dtpStartDate"

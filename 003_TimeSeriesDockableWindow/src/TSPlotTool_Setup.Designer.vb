@@ -77,7 +77,7 @@ Partial Class TSPlotTool_Setup
         '
         'dtpStartDate
         '
-        Me.dtpStartDate.CustomFormat = "MM/dd/yyyy hh:mm"
+        Me.dtpStartDate.CustomFormat = "MM/dd/yyyy HH:mm"
         Me.dtpStartDate.Format = System.Windows.Forms.DateTimePickerFormat.Custom
         Me.dtpStartDate.Location = New System.Drawing.Point(8, 128)
         Me.dtpStartDate.Name = "dtpStartDate"
@@ -86,7 +86,7 @@ Partial Class TSPlotTool_Setup
         '
         'dtpEndDate
         '
-        Me.dtpEndDate.CustomFormat = "MM/dd/yyyy hh:mm"
+        Me.dtpEndDate.CustomFormat = "MM/dd/yyyy HH:mm"
         Me.dtpEndDate.Format = System.Windows.Forms.DateTimePickerFormat.Custom
         Me.dtpEndDate.Location = New System.Drawing.Point(132, 128)
         Me.dtpEndDate.Name = "dtpEndDate"

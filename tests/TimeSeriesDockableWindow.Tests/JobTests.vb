@@ -164,6 +164,13 @@ Public Class JobTests
         Using ext As Extension = Open(), d As New Dialogs
             Dim tool As PlotFluxesTool = PlotFluxesTool(ext, d)
             Dim others() As ESRI.ArcGIS.Carto.FeatureLayer = {ext.Layer("MonitoringPoint"), ext.Layer("RainArea")}
+            ' A raster layer on top of the map is no feature layer and is passed over.
+            Dim withRaster As New ESRI.ArcGIS.Carto.Map(ext.App.Screen)
+            withRaster.AddLayer(New ESRI.ArcGIS.Carto.RasterLayer())
+            For i As Integer = 0 To ext.Map.LayerCount - 1
+                withRaster.AddLayer(ext.Map.Layer(i))
+            Next
+            DirectCast(ext.App.Document, ESRI.ArcGIS.ArcMapUI.IMxDocument).FocusMap = withRaster
 
             Dim over As Drawing.Point = ext.Screen(500, 500)
             tool.OnMouseMove(0, 0, over.X, over.Y)
@@ -251,6 +258,12 @@ Public Class JobTests
             ChartInput.Choose(ext.Chart, p, "Delete Series")
             Assert.Equal(0, ext.Chart.Charts(0).SeriesCollection.Count)
             Assert.Null(ext.ChartForm.GetTSFromChartCollection(name))
+
+            ' A feature that no layer of the map holds is not flashed.
+            ext.App.OpenDocument(ext.Gdb, "ControlVolume")
+            ext.App.Screen.FlashGeometry = Nothing
+            ChartInput.Choose(ext.Chart, ChartInput.Find(ext.Chart, "ChPoint"), "Identify Feature")
+            Assert.Null(ext.App.Screen.FlashGeometry)
             Assert.Empty(d.Messages)
             Assert.Empty(d.Unexpected)
         End Using
@@ -271,11 +284,12 @@ Public Class JobTests
             ChartInput.Choose(ext.Chart, onLeft, "Scaling...", "Linear")
             Assert.Equal(OWC10.ChartScaleTypeEnum.chScaleTypeLinear, left.Scaling.Type)
 
-            Dim applied As Double, range As Form = Nothing
+            Dim applied As Double, range As Form = Nothing, afternoon As String = Nothing
             d.OnNext(Of SetDateRange)(Sub(f)
                                           range = f
                                           Ctl(Of DateTimePicker)(f, "dtpStartDate").Value = TestGdb.Day1.AddDays(1)
-                                          Ctl(Of DateTimePicker)(f, "dtpEndDate").Value = TestGdb.Day1.AddDays(3)
+                                          Ctl(Of DateTimePicker)(f, "dtpEndDate").Value = TestGdb.Day1.AddDays(3).AddHours(15)
+                                          afternoon = Ctl(Of DateTimePicker)(f, "dtpEndDate").Text
                                           Press(f, "btnApply")
                                           applied = bottom.Scaling.Minimum
                                           Ctl(Of DateTimePicker)(f, "dtpEndDate").Value = TestGdb.Day1.AddDays(2)
@@ -283,6 +297,7 @@ Public Class JobTests
                                       End Sub)
             ChartInput.Choose(ext.Chart, onBottom, "Range")
             Assert.Equal(TestGdb.Day1.AddDays(1).ToOADate(), applied)
+            Assert.Equal("01/04/2000 15:00", afternoon)
             Assert.Equal(TestGdb.Day1.AddDays(2).ToOADate(), bottom.Scaling.Maximum)
             Assert.Equal(DialogResult.OK, range.DialogResult)
 
@@ -361,19 +376,42 @@ Public Class JobTests
             Dim doc As ESRI.ArcGIS.ArcMapUI.MxDocument = ext.App.Document
             Dim first As ESRI.ArcGIS.Carto.IMap = ext.Map
 
+            Dim hooks As Func(Of Object, Integer) = Function(map) Subscribers(map, "SelectionChanged").Count(Function(t) t Is window)
             ext.App.OpenDocument(ext.Gdb, "MonitoringPoint")
             Dim opened As ESRI.ArcGIS.Carto.IMap = ext.Map
+            Dim onOpened As Integer = hooks(opened)
             ext.App.NewDocument()
             Dim made As ESRI.ArcGIS.Carto.IMap = ext.Map
+            Dim onMade As Integer = hooks(made)
             Dim added As New ESRI.ArcGIS.Carto.Map(ext.App.Screen)
             doc.FocusMap = added
 
-            For Each map As ESRI.ArcGIS.Carto.IMap In New ESRI.ArcGIS.Carto.IMap() {first, opened, made, added}
-                Assert.Contains(window, Subscribers(map, "SelectionChanged"))
-            Next
+            ' Each map is hooked while it is the focus map, and unhooked when another takes its place.
+            Assert.Equal({1, 1, 1}, {onOpened, onMade, hooks(added)})
+            Assert.Equal({0, 0, 0}, {hooks(first), hooks(opened), hooks(made)})
             Assert.Equal(1, Subscribers(doc, "OpenDocument").Count(Function(t) t Is window))
             Assert.Equal(1, Subscribers(doc.PageLayout, "FocusMapChanged").Count(Function(t) t Is window))
         End Using
+    End Sub
+
+    ' Job 18: the extension's copy of GenUtils: tables, the feature class and the features of a HydroID
+    ' or HydroCode (a class of the feature dataset is searched by HydroCode when it has that field),
+    ' the unit type of a TS type.
+    <Fact>
+    Public Sub Job18_GenUtilsLookUps()
+        Dim gdb As String = TestGdb.Create()
+        Try
+            Assert.True(GenUtils.TableExists("CouplingTable", gdb))
+            Assert.Equal("ControlVolume", GenUtils.GetFeatureClass(10, gdb))
+            Assert.Equal(NorvaNo.LANTEROTimeSeries.UnitTypeEnum.VolumeFlowrate, GenUtils.GetTSUnitTypeFromTSTypeID(1, gdb))
+            Assert.Equal(1L, GenUtils.CheckForDuplicateFeatures(gdb, 2))
+            Dim mp2 As ESRI.ArcGIS.Geodatabase.IFeature = GenUtils.FindFeature(gdb, 2L)
+            Assert.Equal("MP2", mp2.Value(mp2.Fields.FindField("HydroCode")))
+            TestGdb.DropColumn(gdb, "RainArea", "HydroID")
+            Assert.NotNull(GenUtils.FindFeature(gdb, "RA20"))
+        Finally
+            IO.File.Delete(gdb)
+        End Try
     End Sub
 
     ''' <summary>The objects whose handlers an event of the object calls.</summary>
