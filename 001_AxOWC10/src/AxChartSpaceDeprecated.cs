@@ -73,13 +73,13 @@ namespace AxOWC10
             {
             get
             {
-                if ((object)ocx == null)
+                if (ocx == null)
                     throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("ChartLayout", System.Windows.Forms.AxHost.ActiveXInvokeKind.PropertyGet);
                 return ocx.ChartLayout;
             }
             set
             {
-                if ((object)ocx == null)
+                if (ocx == null)
                     throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("ChartLayout", System.Windows.Forms.AxHost.ActiveXInvokeKind.PropertySet);
                 ocx.ChartLayout = value;
             }
@@ -90,13 +90,13 @@ namespace AxOWC10
             {
             get
             {
-                if ((object)ocx == null)
+                if (ocx == null)
                     throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("ChartWrapCount", System.Windows.Forms.AxHost.ActiveXInvokeKind.PropertyGet);
                 return ocx.ChartWrapCount;
             }
             set
             {
-                if ((object)ocx == null)
+                if (ocx == null)
                     throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("ChartWrapCount", System.Windows.Forms.AxHost.ActiveXInvokeKind.PropertySet);
                 ocx.ChartWrapCount = value;
             }
@@ -107,13 +107,13 @@ namespace AxOWC10
             {
             get
             {
-                if ((object)ocx == null)
+                if (ocx == null)
                     throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("EnableEvents", System.Windows.Forms.AxHost.ActiveXInvokeKind.PropertyGet);
                 return ocx.EnableEvents;
             }
             set
             {
-                if ((object)ocx == null)
+                if (ocx == null)
                     throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("EnableEvents", System.Windows.Forms.AxHost.ActiveXInvokeKind.PropertySet);
                 ocx.EnableEvents = value;
             }
@@ -124,13 +124,13 @@ namespace AxOWC10
             {
             get
             {
-                if ((object)ocx == null)
+                if (ocx == null)
                     throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("HasChartSpaceLegend", System.Windows.Forms.AxHost.ActiveXInvokeKind.PropertyGet);
                 return ocx.HasChartSpaceLegend;
             }
             set
             {
-                if ((object)ocx == null)
+                if (ocx == null)
                     throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("HasChartSpaceLegend", System.Windows.Forms.AxHost.ActiveXInvokeKind.PropertySet);
                 ocx.HasChartSpaceLegend = value;
             }
@@ -141,7 +141,7 @@ namespace AxOWC10
             {
             get
             {
-                if ((object)ocx == null)
+                if (ocx == null)
                     throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("MajorVersion", System.Windows.Forms.AxHost.ActiveXInvokeKind.PropertyGet);
                 return ocx.MajorVersion;
             }
@@ -152,7 +152,7 @@ namespace AxOWC10
             {
             get
             {
-                if ((object)ocx == null)
+                if (ocx == null)
                     throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("MinorVersion", System.Windows.Forms.AxHost.ActiveXInvokeKind.PropertyGet);
                 return ocx.MinorVersion;
             }
@@ -163,7 +163,7 @@ namespace AxOWC10
             {
             get
             {
-                if ((object)ocx == null)
+                if (ocx == null)
                     throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("BuildNumber", System.Windows.Forms.AxHost.ActiveXInvokeKind.PropertyGet);
                 return ocx.BuildNumber;
             }
@@ -178,13 +178,13 @@ namespace AxOWC10
             {
             get
             {
-                if ((object)ocx == null)
+                if (ocx == null)
                     throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("ScreenUpdating", System.Windows.Forms.AxHost.ActiveXInvokeKind.PropertyGet);
                 return ocx.ScreenUpdating;
             }
             set
             {
-                if ((object)ocx == null)
+                if (ocx == null)
                     throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("ScreenUpdating", System.Windows.Forms.AxHost.ActiveXInvokeKind.PropertySet);
                 ocx.ScreenUpdating = value;
             }
@@ -195,7 +195,7 @@ namespace AxOWC10
             {
             get
             {
-                if ((object)ocx == null)
+                if (ocx == null)
                     throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("Border", System.Windows.Forms.AxHost.ActiveXInvokeKind.PropertyGet);
                 return ocx.Border;
             }
@@ -206,7 +206,7 @@ namespace AxOWC10
             {
             get
             {
-                if ((object)ocx == null)
+                if (ocx == null)
                     throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("Charts", System.Windows.Forms.AxHost.ActiveXInvokeKind.PropertyGet);
                 return ocx.Charts;
             }
@@ -245,13 +245,13 @@ namespace AxOWC10
             {
             get
             {
-                if ((object)ocx == null)
+                if (ocx == null)
                     throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("DataMember", System.Windows.Forms.AxHost.ActiveXInvokeKind.PropertyGet);
                 return ocx.DataMember;
             }
             set
             {
-                if ((object)ocx == null)
+                if (ocx == null)
                     throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("DataMember", System.Windows.Forms.AxHost.ActiveXInvokeKind.PropertySet);
                 ocx.DataMember = value;
             }
@@ -262,7 +262,7 @@ namespace AxOWC10
             {
             get
             {
-                if ((object)ocx == null)
+                if (ocx == null)
                     throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("DataSourceType", System.Windows.Forms.AxHost.ActiveXInvokeKind.PropertyGet);
                 return ocx.DataSourceType;
             }
@@ -273,13 +273,13 @@ namespace AxOWC10
             {
             get
             {
-                if ((object)ocx == null)
+                if (ocx == null)
                     throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("HasChartSpaceTitle", System.Windows.Forms.AxHost.ActiveXInvokeKind.PropertyGet);
                 return ocx.HasChartSpaceTitle;
             }
             set
             {
-                if ((object)ocx == null)
+                if (ocx == null)
                     throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("HasChartSpaceTitle", System.Windows.Forms.AxHost.ActiveXInvokeKind.PropertySet);
                 ocx.HasChartSpaceTitle = value;
             }
@@ -290,7 +290,7 @@ namespace AxOWC10
             {
             get
             {
-                if ((object)ocx == null)
+                if (ocx == null)
                     throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("Interior", System.Windows.Forms.AxHost.ActiveXInvokeKind.PropertyGet);
                 return ocx.Interior;
             }
@@ -301,7 +301,7 @@ namespace AxOWC10
             {
             get
             {
-                if ((object)ocx == null)
+                if (ocx == null)
                     throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("ChartSpaceLegend", System.Windows.Forms.AxHost.ActiveXInvokeKind.PropertyGet);
                 return ocx.ChartSpaceLegend;
             }
@@ -312,7 +312,7 @@ namespace AxOWC10
             {
             get
             {
-                if ((object)ocx == null)
+                if (ocx == null)
                     throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("Selection", System.Windows.Forms.AxHost.ActiveXInvokeKind.PropertyGet);
                 return ocx.Selection;
             }
@@ -323,7 +323,7 @@ namespace AxOWC10
             {
             get
             {
-                if ((object)ocx == null)
+                if (ocx == null)
                     throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("SelectionType", System.Windows.Forms.AxHost.ActiveXInvokeKind.PropertyGet);
                 return ocx.SelectionType;
             }
@@ -334,13 +334,13 @@ namespace AxOWC10
             {
             get
             {
-                if ((object)ocx == null)
+                if (ocx == null)
                     throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("HasSelectionMarks", System.Windows.Forms.AxHost.ActiveXInvokeKind.PropertyGet);
                 return ocx.HasSelectionMarks;
             }
             set
             {
-                if ((object)ocx == null)
+                if (ocx == null)
                     throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("HasSelectionMarks", System.Windows.Forms.AxHost.ActiveXInvokeKind.PropertySet);
                 ocx.HasSelectionMarks = value;
             }
@@ -351,13 +351,13 @@ namespace AxOWC10
             {
             get
             {
-                if ((object)ocx == null)
+                if (ocx == null)
                     throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("DisplayPropertyToolbox", System.Windows.Forms.AxHost.ActiveXInvokeKind.PropertyGet);
                 return ocx.DisplayPropertyToolbox;
             }
             set
             {
-                if ((object)ocx == null)
+                if (ocx == null)
                     throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("DisplayPropertyToolbox", System.Windows.Forms.AxHost.ActiveXInvokeKind.PropertySet);
                 ocx.DisplayPropertyToolbox = value;
             }
@@ -368,7 +368,7 @@ namespace AxOWC10
             {
             get
             {
-                if ((object)ocx == null)
+                if (ocx == null)
                     throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("ChartSpaceTitle", System.Windows.Forms.AxHost.ActiveXInvokeKind.PropertyGet);
                 return ocx.ChartSpaceTitle;
             }
@@ -379,7 +379,7 @@ namespace AxOWC10
             {
             get
             {
-                if ((object)ocx == null)
+                if (ocx == null)
                     throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("Version", System.Windows.Forms.AxHost.ActiveXInvokeKind.PropertyGet);
                 return ocx.Version;
             }
@@ -390,13 +390,13 @@ namespace AxOWC10
             {
             get
             {
-                if ((object)ocx == null)
+                if (ocx == null)
                     throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("XMLData", System.Windows.Forms.AxHost.ActiveXInvokeKind.PropertyGet);
                 return ocx.XMLData;
             }
             set
             {
-                if ((object)ocx == null)
+                if (ocx == null)
                     throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("XMLData", System.Windows.Forms.AxHost.ActiveXInvokeKind.PropertySet);
                 ocx.XMLData = value;
             }
@@ -411,7 +411,7 @@ namespace AxOWC10
             {
             get
             {
-                if ((object)ocx == null)
+                if (ocx == null)
                     throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("Constants", System.Windows.Forms.AxHost.ActiveXInvokeKind.PropertyGet);
                 return ocx.Constants;
             }
@@ -422,7 +422,7 @@ namespace AxOWC10
             {
             get
             {
-                if ((object)ocx == null)
+                if (ocx == null)
                     throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("CanUndo", System.Windows.Forms.AxHost.ActiveXInvokeKind.PropertyGet);
                 return ocx.CanUndo;
             }
@@ -433,13 +433,13 @@ namespace AxOWC10
             {
             get
             {
-                if ((object)ocx == null)
+                if (ocx == null)
                     throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("AllowLayoutEvents", System.Windows.Forms.AxHost.ActiveXInvokeKind.PropertyGet);
                 return ocx.AllowLayoutEvents;
             }
             set
             {
-                if ((object)ocx == null)
+                if (ocx == null)
                     throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("AllowLayoutEvents", System.Windows.Forms.AxHost.ActiveXInvokeKind.PropertySet);
                 ocx.AllowLayoutEvents = value;
             }
@@ -450,13 +450,13 @@ namespace AxOWC10
             {
             get
             {
-                if ((object)ocx == null)
+                if (ocx == null)
                     throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("AllowRenderEvents", System.Windows.Forms.AxHost.ActiveXInvokeKind.PropertyGet);
                 return ocx.AllowRenderEvents;
             }
             set
             {
-                if ((object)ocx == null)
+                if (ocx == null)
                     throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("AllowRenderEvents", System.Windows.Forms.AxHost.ActiveXInvokeKind.PropertySet);
                 ocx.AllowRenderEvents = value;
             }
@@ -467,13 +467,13 @@ namespace AxOWC10
             {
             get
             {
-                if ((object)ocx == null)
+                if (ocx == null)
                     throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("AllowPointRenderEvents", System.Windows.Forms.AxHost.ActiveXInvokeKind.PropertyGet);
                 return ocx.AllowPointRenderEvents;
             }
             set
             {
-                if ((object)ocx == null)
+                if (ocx == null)
                     throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("AllowPointRenderEvents", System.Windows.Forms.AxHost.ActiveXInvokeKind.PropertySet);
                 ocx.AllowPointRenderEvents = value;
             }
@@ -488,13 +488,13 @@ namespace AxOWC10
             {
             get
             {
-                if ((object)ocx == null)
+                if (ocx == null)
                     throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("CtlEnabled", System.Windows.Forms.AxHost.ActiveXInvokeKind.PropertyGet);
                 return ocx.Enabled;
             }
             set
             {
-                if ((object)ocx == null)
+                if (ocx == null)
                     throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("CtlEnabled", System.Windows.Forms.AxHost.ActiveXInvokeKind.PropertySet);
                 ocx.Enabled = value;
             }
@@ -505,7 +505,7 @@ namespace AxOWC10
             {
             get
             {
-                if ((object)ocx == null)
+                if (ocx == null)
                     throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("RevisionNumber", System.Windows.Forms.AxHost.ActiveXInvokeKind.PropertyGet);
                 return ocx.RevisionNumber;
             }
@@ -516,13 +516,13 @@ namespace AxOWC10
             {
             get
             {
-                if ((object)ocx == null)
+                if (ocx == null)
                     throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("PrintQuality3D", System.Windows.Forms.AxHost.ActiveXInvokeKind.PropertyGet);
                 return ocx.PrintQuality3D;
             }
             set
             {
-                if ((object)ocx == null)
+                if (ocx == null)
                     throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("PrintQuality3D", System.Windows.Forms.AxHost.ActiveXInvokeKind.PropertySet);
                 ocx.PrintQuality3D = value;
             }
@@ -533,13 +533,13 @@ namespace AxOWC10
             {
             get
             {
-                if ((object)ocx == null)
+                if (ocx == null)
                     throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("DisplayScreenTips", System.Windows.Forms.AxHost.ActiveXInvokeKind.PropertyGet);
                 return ocx.DisplayScreenTips;
             }
             set
             {
-                if ((object)ocx == null)
+                if (ocx == null)
                     throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("DisplayScreenTips", System.Windows.Forms.AxHost.ActiveXInvokeKind.PropertySet);
                 ocx.DisplayScreenTips = value;
             }
@@ -550,13 +550,13 @@ namespace AxOWC10
             {
             get
             {
-                if ((object)ocx == null)
+                if (ocx == null)
                     throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("ConnectionString", System.Windows.Forms.AxHost.ActiveXInvokeKind.PropertyGet);
                 return ocx.ConnectionString;
             }
             set
             {
-                if ((object)ocx == null)
+                if (ocx == null)
                     throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("ConnectionString", System.Windows.Forms.AxHost.ActiveXInvokeKind.PropertySet);
                 ocx.ConnectionString = value;
             }
@@ -567,13 +567,13 @@ namespace AxOWC10
             {
             get
             {
-                if ((object)ocx == null)
+                if (ocx == null)
                     throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("CommandText", System.Windows.Forms.AxHost.ActiveXInvokeKind.PropertyGet);
                 return ocx.CommandText;
             }
             set
             {
-                if ((object)ocx == null)
+                if (ocx == null)
                     throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("CommandText", System.Windows.Forms.AxHost.ActiveXInvokeKind.PropertySet);
                 ocx.CommandText = value;
             }
@@ -584,7 +584,7 @@ namespace AxOWC10
             {
             get
             {
-                if ((object)ocx == null)
+                if (ocx == null)
                     throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("InternalPivotTable", System.Windows.Forms.AxHost.ActiveXInvokeKind.PropertyGet);
                 return ocx.InternalPivotTable;
             }
@@ -595,13 +595,13 @@ namespace AxOWC10
             {
             get
             {
-                if ((object)ocx == null)
+                if (ocx == null)
                     throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("HasSeriesByRows", System.Windows.Forms.AxHost.ActiveXInvokeKind.PropertyGet);
                 return ocx.HasSeriesByRows;
             }
             set
             {
-                if ((object)ocx == null)
+                if (ocx == null)
                     throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("HasSeriesByRows", System.Windows.Forms.AxHost.ActiveXInvokeKind.PropertySet);
                 ocx.HasSeriesByRows = value;
             }
@@ -612,13 +612,13 @@ namespace AxOWC10
             {
             get
             {
-                if ((object)ocx == null)
+                if (ocx == null)
                     throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("PlotAllAggregates", System.Windows.Forms.AxHost.ActiveXInvokeKind.PropertyGet);
                 return ocx.PlotAllAggregates;
             }
             set
             {
-                if ((object)ocx == null)
+                if (ocx == null)
                     throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("PlotAllAggregates", System.Windows.Forms.AxHost.ActiveXInvokeKind.PropertySet);
                 ocx.PlotAllAggregates = value;
             }
@@ -629,13 +629,13 @@ namespace AxOWC10
             {
             get
             {
-                if ((object)ocx == null)
+                if (ocx == null)
                     throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("HasMultipleCharts", System.Windows.Forms.AxHost.ActiveXInvokeKind.PropertyGet);
                 return ocx.HasMultipleCharts;
             }
             set
             {
-                if ((object)ocx == null)
+                if (ocx == null)
                     throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("HasMultipleCharts", System.Windows.Forms.AxHost.ActiveXInvokeKind.PropertySet);
                 ocx.HasMultipleCharts = value;
             }
@@ -646,13 +646,13 @@ namespace AxOWC10
             {
             get
             {
-                if ((object)ocx == null)
+                if (ocx == null)
                     throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("DisplayFieldList", System.Windows.Forms.AxHost.ActiveXInvokeKind.PropertyGet);
                 return ocx.DisplayFieldList;
             }
             set
             {
-                if ((object)ocx == null)
+                if (ocx == null)
                     throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("DisplayFieldList", System.Windows.Forms.AxHost.ActiveXInvokeKind.PropertySet);
                 ocx.DisplayFieldList = value;
             }
@@ -663,13 +663,13 @@ namespace AxOWC10
             {
             get
             {
-                if ((object)ocx == null)
+                if (ocx == null)
                     throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("HasPassiveAlerts", System.Windows.Forms.AxHost.ActiveXInvokeKind.PropertyGet);
                 return ocx.HasPassiveAlerts;
             }
             set
             {
-                if ((object)ocx == null)
+                if (ocx == null)
                     throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("HasPassiveAlerts", System.Windows.Forms.AxHost.ActiveXInvokeKind.PropertySet);
                 ocx.HasPassiveAlerts = value;
             }
@@ -680,13 +680,13 @@ namespace AxOWC10
             {
             get
             {
-                if ((object)ocx == null)
+                if (ocx == null)
                     throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("DataSourceName", System.Windows.Forms.AxHost.ActiveXInvokeKind.PropertyGet);
                 return ocx.DataSourceName;
             }
             set
             {
-                if ((object)ocx == null)
+                if (ocx == null)
                     throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("DataSourceName", System.Windows.Forms.AxHost.ActiveXInvokeKind.PropertySet);
                 ocx.DataSourceName = value;
             }
@@ -697,13 +697,13 @@ namespace AxOWC10
             {
             get
             {
-                if ((object)ocx == null)
+                if (ocx == null)
                     throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("DisplayFieldButtons", System.Windows.Forms.AxHost.ActiveXInvokeKind.PropertyGet);
                 return ocx.DisplayFieldButtons;
             }
             set
             {
-                if ((object)ocx == null)
+                if (ocx == null)
                     throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("DisplayFieldButtons", System.Windows.Forms.AxHost.ActiveXInvokeKind.PropertySet);
                 ocx.DisplayFieldButtons = value;
             }
@@ -714,7 +714,7 @@ namespace AxOWC10
             {
             get
             {
-                if ((object)ocx == null)
+                if (ocx == null)
                     throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("SelectionList", System.Windows.Forms.AxHost.ActiveXInvokeKind.PropertyGet);
                 return ocx.SelectionList;
             }
@@ -725,13 +725,13 @@ namespace AxOWC10
             {
             get
             {
-                if ((object)ocx == null)
+                if (ocx == null)
                     throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("HasPlotDetails", System.Windows.Forms.AxHost.ActiveXInvokeKind.PropertyGet);
                 return ocx.HasPlotDetails;
             }
             set
             {
-                if ((object)ocx == null)
+                if (ocx == null)
                     throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("HasPlotDetails", System.Windows.Forms.AxHost.ActiveXInvokeKind.PropertySet);
                 ocx.HasPlotDetails = value;
             }
@@ -742,13 +742,13 @@ namespace AxOWC10
             {
             get
             {
-                if ((object)ocx == null)
+                if (ocx == null)
                     throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("AllowScreenTipEvents", System.Windows.Forms.AxHost.ActiveXInvokeKind.PropertyGet);
                 return ocx.AllowScreenTipEvents;
             }
             set
             {
-                if ((object)ocx == null)
+                if (ocx == null)
                     throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("AllowScreenTipEvents", System.Windows.Forms.AxHost.ActiveXInvokeKind.PropertySet);
                 ocx.AllowScreenTipEvents = value;
             }
@@ -759,7 +759,7 @@ namespace AxOWC10
             {
             get
             {
-                if ((object)ocx == null)
+                if (ocx == null)
                     throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("Commands", System.Windows.Forms.AxHost.ActiveXInvokeKind.PropertyGet);
                 return ocx.Commands;
             }
@@ -770,13 +770,13 @@ namespace AxOWC10
             {
             get
             {
-                if ((object)ocx == null)
+                if (ocx == null)
                     throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("AllowPropertyToolbox", System.Windows.Forms.AxHost.ActiveXInvokeKind.PropertyGet);
                 return ocx.AllowPropertyToolbox;
             }
             set
             {
-                if ((object)ocx == null)
+                if (ocx == null)
                     throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("AllowPropertyToolbox", System.Windows.Forms.AxHost.ActiveXInvokeKind.PropertySet);
                 ocx.AllowPropertyToolbox = value;
             }
@@ -787,13 +787,13 @@ namespace AxOWC10
             {
             get
             {
-                if ((object)ocx == null)
+                if (ocx == null)
                     throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("AllowGrouping", System.Windows.Forms.AxHost.ActiveXInvokeKind.PropertyGet);
                 return ocx.AllowGrouping;
             }
             set
             {
-                if ((object)ocx == null)
+                if (ocx == null)
                     throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("AllowGrouping", System.Windows.Forms.AxHost.ActiveXInvokeKind.PropertySet);
                 ocx.AllowGrouping = value;
             }
@@ -804,13 +804,13 @@ namespace AxOWC10
             {
             get
             {
-                if ((object)ocx == null)
+                if (ocx == null)
                     throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("AllowFiltering", System.Windows.Forms.AxHost.ActiveXInvokeKind.PropertyGet);
                 return ocx.AllowFiltering;
             }
             set
             {
-                if ((object)ocx == null)
+                if (ocx == null)
                     throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("AllowFiltering", System.Windows.Forms.AxHost.ActiveXInvokeKind.PropertySet);
                 ocx.AllowFiltering = value;
             }
@@ -825,7 +825,7 @@ namespace AxOWC10
             {
             get
             {
-                if ((object)ocx == null)
+                if (ocx == null)
                     throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("CtlTop", System.Windows.Forms.AxHost.ActiveXInvokeKind.PropertyGet);
                 return ocx.Top;
             }
@@ -836,7 +836,7 @@ namespace AxOWC10
             {
             get
             {
-                if ((object)ocx == null)
+                if (ocx == null)
                     throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("CtlLeft", System.Windows.Forms.AxHost.ActiveXInvokeKind.PropertyGet);
                 return ocx.Left;
             }
@@ -847,7 +847,7 @@ namespace AxOWC10
             {
             get
             {
-                if ((object)ocx == null)
+                if (ocx == null)
                     throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("CtlBottom", System.Windows.Forms.AxHost.ActiveXInvokeKind.PropertyGet);
                 return ocx.Bottom;
             }
@@ -858,7 +858,7 @@ namespace AxOWC10
             {
             get
             {
-                if ((object)ocx == null)
+                if (ocx == null)
                     throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("CtlRight", System.Windows.Forms.AxHost.ActiveXInvokeKind.PropertyGet);
                 return ocx.Right;
             }
@@ -869,13 +869,13 @@ namespace AxOWC10
             {
             get
             {
-                if ((object)ocx == null)
+                if (ocx == null)
                     throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("HasUnifiedScales", System.Windows.Forms.AxHost.ActiveXInvokeKind.PropertyGet);
                 return ocx.HasUnifiedScales;
             }
             set
             {
-                if ((object)ocx == null)
+                if (ocx == null)
                     throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("HasUnifiedScales", System.Windows.Forms.AxHost.ActiveXInvokeKind.PropertySet);
                 ocx.HasUnifiedScales = value;
             }
@@ -886,13 +886,13 @@ namespace AxOWC10
             {
             get
             {
-                if ((object)ocx == null)
+                if (ocx == null)
                     throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("DisplayToolbar", System.Windows.Forms.AxHost.ActiveXInvokeKind.PropertyGet);
                 return ocx.DisplayToolbar;
             }
             set
             {
-                if ((object)ocx == null)
+                if (ocx == null)
                     throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("DisplayToolbar", System.Windows.Forms.AxHost.ActiveXInvokeKind.PropertySet);
                 ocx.DisplayToolbar = value;
             }
@@ -903,7 +903,7 @@ namespace AxOWC10
             {
             get
             {
-                if ((object)ocx == null)
+                if (ocx == null)
                     throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("Toolbar", System.Windows.Forms.AxHost.ActiveXInvokeKind.PropertyGet);
                 return ocx.Toolbar;
             }
@@ -914,7 +914,7 @@ namespace AxOWC10
             {
             get
             {
-                if ((object)ocx == null)
+                if (ocx == null)
                     throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("ViewOnlyMode", System.Windows.Forms.AxHost.ActiveXInvokeKind.PropertyGet);
                 return ocx.ViewOnlyMode;
             }
@@ -925,13 +925,13 @@ namespace AxOWC10
             {
             get
             {
-                if ((object)ocx == null)
+                if (ocx == null)
                     throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("IsDirty", System.Windows.Forms.AxHost.ActiveXInvokeKind.PropertyGet);
                 return ocx.IsDirty;
             }
             set
             {
-                if ((object)ocx == null)
+                if (ocx == null)
                     throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("IsDirty", System.Windows.Forms.AxHost.ActiveXInvokeKind.PropertySet);
                 ocx.IsDirty = value;
             }
@@ -942,7 +942,7 @@ namespace AxOWC10
             {
             get
             {
-                if ((object)ocx == null)
+                if (ocx == null)
                     throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("LanguageSettings", System.Windows.Forms.AxHost.ActiveXInvokeKind.PropertyGet);
                 return ocx.LanguageSettings;
             }
@@ -957,7 +957,7 @@ namespace AxOWC10
             {
             get
             {
-                if ((object)ocx == null)
+                if (ocx == null)
                     throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("CtlParent", System.Windows.Forms.AxHost.ActiveXInvokeKind.PropertyGet);
                 return ocx.Parent;
             }
@@ -968,13 +968,13 @@ namespace AxOWC10
             {
             get
             {
-                if ((object)ocx == null)
+                if (ocx == null)
                     throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("HasRuntimeSelection", System.Windows.Forms.AxHost.ActiveXInvokeKind.PropertyGet);
                 return ocx.HasRuntimeSelection;
             }
             set
             {
-                if ((object)ocx == null)
+                if (ocx == null)
                     throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("HasRuntimeSelection", System.Windows.Forms.AxHost.ActiveXInvokeKind.PropertySet);
                 ocx.HasRuntimeSelection = value;
             }
@@ -985,13 +985,13 @@ namespace AxOWC10
             {
             get
             {
-                if ((object)ocx == null)
+                if (ocx == null)
                     throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("DisplayBranding", System.Windows.Forms.AxHost.ActiveXInvokeKind.PropertyGet);
                 return ocx.DisplayBranding;
             }
             set
             {
-                if ((object)ocx == null)
+                if (ocx == null)
                     throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("DisplayBranding", System.Windows.Forms.AxHost.ActiveXInvokeKind.PropertySet);
                 ocx.DisplayBranding = value;
             }
@@ -1002,13 +1002,13 @@ namespace AxOWC10
             {
             get
             {
-                if ((object)ocx == null)
+                if (ocx == null)
                     throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("DisplayOfficeLogo", System.Windows.Forms.AxHost.ActiveXInvokeKind.PropertyGet);
                 return ocx.DisplayOfficeLogo;
             }
             set
             {
-                if ((object)ocx == null)
+                if (ocx == null)
                     throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("DisplayOfficeLogo", System.Windows.Forms.AxHost.ActiveXInvokeKind.PropertySet);
                 ocx.DisplayOfficeLogo = value;
             }
@@ -1019,7 +1019,7 @@ namespace AxOWC10
             {
             get
             {
-                if ((object)ocx == null)
+                if (ocx == null)
                     throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("ObjectType", System.Windows.Forms.AxHost.ActiveXInvokeKind.PropertyGet);
                 return ocx.ObjectType;
             }
@@ -1379,19 +1379,19 @@ namespace AxOWC10
         /// </summary>
         public virtual void OkToBindToControlByName()
         {
-            if ((object)ocx == null)
+            if (ocx == null)
                 throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("OkToBindToControlByName", System.Windows.Forms.AxHost.ActiveXInvokeKind.MethodInvoke);
             ocx.OkToBindToControlByName();
         }
         public virtual void ClearUndo()
         {
-            if ((object)ocx == null)
+            if (ocx == null)
                 throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("ClearUndo", System.Windows.Forms.AxHost.ActiveXInvokeKind.MethodInvoke);
             ocx.ClearUndo();
         }
         public virtual int GetDataSourceIndex(OWC10.ChartDimensionsEnum dimension)
         {
-            if ((object)ocx == null)
+            if (ocx == null)
                 throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("GetDataSourceIndex", System.Windows.Forms.AxHost.ActiveXInvokeKind.MethodInvoke);
             return ocx.GetDataSourceIndex(dimension);
         }
@@ -1401,13 +1401,13 @@ namespace AxOWC10
         /// </summary>
         public virtual object get_International(object index)
         {
-            if ((object)ocx == null)
+            if (ocx == null)
                 throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("get_International", System.Windows.Forms.AxHost.ActiveXInvokeKind.MethodInvoke);
             return ocx.get_International(index);
         }
         public virtual void Repaint()
         {
-            if ((object)ocx == null)
+            if (ocx == null)
                 throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("Repaint", System.Windows.Forms.AxHost.ActiveXInvokeKind.MethodInvoke);
             ocx.Repaint();
         }
@@ -1417,7 +1417,7 @@ namespace AxOWC10
         /// </summary>
         public virtual void SetSpreadsheetData(string dataReference, [System.Runtime.InteropServices.OptionalAttribute] bool seriesByRows)
         {
-            if ((object)ocx == null)
+            if (ocx == null)
                 throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("SetSpreadsheetData", System.Windows.Forms.AxHost.ActiveXInvokeKind.MethodInvoke);
             ocx.SetSpreadsheetData(dataReference, seriesByRows);
         }
@@ -1427,31 +1427,31 @@ namespace AxOWC10
         /// </summary>
         public virtual object GetPicture([System.Runtime.InteropServices.OptionalAttribute] string filterName, [System.Runtime.InteropServices.OptionalAttribute] int width, [System.Runtime.InteropServices.OptionalAttribute] int height)
         {
-            if ((object)ocx == null)
+            if (ocx == null)
                 throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("GetPicture", System.Windows.Forms.AxHost.ActiveXInvokeKind.MethodInvoke);
             return ocx.GetPicture(filterName, width, height);
         }
         public virtual void ShowContextMenu(int x, int y, object menu)
         {
-            if ((object)ocx == null)
+            if (ocx == null)
                 throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("ShowContextMenu", System.Windows.Forms.AxHost.ActiveXInvokeKind.MethodInvoke);
             ocx.ShowContextMenu(x, y, menu);
         }
         public virtual void LocateDataSource()
         {
-            if ((object)ocx == null)
+            if (ocx == null)
                 throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("LocateDataSource", System.Windows.Forms.AxHost.ActiveXInvokeKind.MethodInvoke);
             ocx.LocateDataSource();
         }
         public virtual void FieldListAddTo(object punk, int lPos)
         {
-            if ((object)ocx == null)
+            if (ocx == null)
                 throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("FieldListAddTo", System.Windows.Forms.AxHost.ActiveXInvokeKind.MethodInvoke);
             ocx.FieldListAddTo(punk, lPos);
         }
         public virtual OWC10.ChDropZone DropZones(OWC10.ChartDropZonesEnum dz)
         {
-            if ((object)ocx == null)
+            if (ocx == null)
                 throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("DropZones", System.Windows.Forms.AxHost.ActiveXInvokeKind.MethodInvoke);
             return ocx.DropZones(dz);
         }
@@ -1461,25 +1461,25 @@ namespace AxOWC10
         /// </summary>
         public virtual void SetData(OWC10.ChartDimensionsEnum dimension, int dataSourceIndex, [System.Runtime.InteropServices.OptionalAttribute] object dataReference)
         {
-            if ((object)ocx == null)
+            if (ocx == null)
                 throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("SetData", System.Windows.Forms.AxHost.ActiveXInvokeKind.MethodInvoke);
             ocx.SetData(dimension, dataSourceIndex, dataReference);
         }
         public virtual object RangeFromPoint(int x, int y)
         {
-            if ((object)ocx == null)
+            if (ocx == null)
                 throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("RangeFromPoint", System.Windows.Forms.AxHost.ActiveXInvokeKind.MethodInvoke);
             return ocx.RangeFromPoint(x, y);
         }
         public virtual void Undo()
         {
-            if ((object)ocx == null)
+            if (ocx == null)
                 throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("Undo", System.Windows.Forms.AxHost.ActiveXInvokeKind.MethodInvoke);
             ocx.Undo();
         }
         public virtual void EndUndo()
         {
-            if ((object)ocx == null)
+            if (ocx == null)
                 throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("EndUndo", System.Windows.Forms.AxHost.ActiveXInvokeKind.MethodInvoke);
             ocx.EndUndo();
         }
@@ -1489,7 +1489,7 @@ namespace AxOWC10
         /// </summary>
         public virtual void BeginUndo()
         {
-            if ((object)ocx == null)
+            if (ocx == null)
                 throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("BeginUndo", System.Windows.Forms.AxHost.ActiveXInvokeKind.MethodInvoke);
             ocx.BeginUndo();
         }
@@ -1498,7 +1498,7 @@ namespace AxOWC10
         /// </summary>
         public virtual void CtlSelect()
         {
-            if ((object)ocx == null)
+            if (ocx == null)
                 throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("CtlSelect", System.Windows.Forms.AxHost.ActiveXInvokeKind.MethodInvoke);
             ocx.Select();
         }
@@ -1507,7 +1507,7 @@ namespace AxOWC10
         /// </summary>
         public virtual void CtlRefresh()
         {
-            if ((object)ocx == null)
+            if (ocx == null)
                 throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("CtlRefresh", System.Windows.Forms.AxHost.ActiveXInvokeKind.MethodInvoke);
             ocx.Refresh();
         }
@@ -1517,19 +1517,19 @@ namespace AxOWC10
         /// </summary>
         public virtual void ExportPicture([System.Runtime.InteropServices.OptionalAttribute] string filename, [System.Runtime.InteropServices.OptionalAttribute] string filterName, [System.Runtime.InteropServices.OptionalAttribute] int width, [System.Runtime.InteropServices.OptionalAttribute] int height)
         {
-            if ((object)ocx == null)
+            if (ocx == null)
                 throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("ExportPicture", System.Windows.Forms.AxHost.ActiveXInvokeKind.MethodInvoke);
             ocx.ExportPicture(filename, filterName, width, height);
         }
         public virtual void ShowHelp(int iTopic)
         {
-            if ((object)ocx == null)
+            if (ocx == null)
                 throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("ShowHelp", System.Windows.Forms.AxHost.ActiveXInvokeKind.MethodInvoke);
             ocx.ShowHelp(iTopic);
         }
         public virtual void Clear()
         {
-            if ((object)ocx == null)
+            if (ocx == null)
                 throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("Clear", System.Windows.Forms.AxHost.ActiveXInvokeKind.MethodInvoke);
             ocx.Clear();
         }
@@ -1539,13 +1539,13 @@ namespace AxOWC10
         /// </summary>
         public virtual void Load(string filename)
         {
-            if ((object)ocx == null)
+            if (ocx == null)
                 throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("Load", System.Windows.Forms.AxHost.ActiveXInvokeKind.MethodInvoke);
             ocx.Load(filename);
         }
         public virtual void BuildLitChart()
         {
-            if ((object)ocx == null)
+            if (ocx == null)
                 throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("BuildLitChart", System.Windows.Forms.AxHost.ActiveXInvokeKind.MethodInvoke);
             ocx.BuildLitChart();
         }
@@ -1609,132 +1609,132 @@ namespace AxOWC10
         /// </summary>
         internal void RaiseOnViewChange(object sender, System.EventArgs e)
         {
-            if ((object)onViewChange != null)
+            if (onViewChange != null)
                 onViewChange(sender, e);
         }
         internal void RaiseOnAfterLayout(object sender, IChartEvents_AfterLayoutEvent e)
         {
-            if ((object)onAfterLayout != null)
+            if (onAfterLayout != null)
                 onAfterLayout(sender, e);
         }
         internal void RaiseOnAfterFinalRender(object sender, IChartEvents_AfterFinalRenderEvent e)
         {
-            if ((object)onAfterFinalRender != null)
+            if (onAfterFinalRender != null)
                 onAfterFinalRender(sender, e);
         }
         internal void RaiseOnAfterRender(object sender, IChartEvents_AfterRenderEvent e)
         {
-            if ((object)onAfterRender != null)
+            if (onAfterRender != null)
                 onAfterRender(sender, e);
         }
         internal void RaiseOnBeforeRender(object sender, IChartEvents_BeforeRenderEvent e)
         {
-            if ((object)onBeforeRender != null)
+            if (onBeforeRender != null)
                 onBeforeRender(sender, e);
         }
         internal void RaiseOnBeforeContextMenu(object sender, IChartEvents_BeforeContextMenuEvent e)
         {
-            if ((object)onBeforeContextMenu != null)
+            if (onBeforeContextMenu != null)
                 onBeforeContextMenu(sender, e);
         }
         internal void RaiseOnCommandExecute(object sender, IChartEvents_CommandExecuteEvent e)
         {
-            if ((object)onCommandExecute != null)
+            if (onCommandExecute != null)
                 onCommandExecute(sender, e);
         }
         internal void RaiseOnCommandBeforeExecute(object sender, IChartEvents_CommandBeforeExecuteEvent e)
         {
-            if ((object)onCommandBeforeExecute != null)
+            if (onCommandBeforeExecute != null)
                 onCommandBeforeExecute(sender, e);
         }
         internal void RaiseOnCommandTipText(object sender, IChartEvents_CommandTipTextEvent e)
         {
-            if ((object)onCommandTipText != null)
+            if (onCommandTipText != null)
                 onCommandTipText(sender, e);
         }
         internal void RaiseOnCommandChecked(object sender, IChartEvents_CommandCheckedEvent e)
         {
-            if ((object)onCommandChecked != null)
+            if (onCommandChecked != null)
                 onCommandChecked(sender, e);
         }
         internal void RaiseOnCommandEnabled(object sender, IChartEvents_CommandEnabledEvent e)
         {
-            if ((object)onCommandEnabled != null)
+            if (onCommandEnabled != null)
                 onCommandEnabled(sender, e);
         }
         internal void RaiseOnBeforeScreenTip(object sender, IChartEvents_BeforeScreenTipEvent e)
         {
-            if ((object)onBeforeScreenTip != null)
+            if (onBeforeScreenTip != null)
                 onBeforeScreenTip(sender, e);
         }
         internal void RaiseOnSelectionChange(object sender, System.EventArgs e)
         {
-            if ((object)onSelectionChange != null)
+            if (onSelectionChange != null)
                 onSelectionChange(sender, e);
         }
         internal void RaiseOnMouseWheelEvent(object sender, IChartEvents_MouseWheelEvent e)
         {
-            if ((object)onMouseWheelEvent != null)
+            if (onMouseWheelEvent != null)
                 onMouseWheelEvent(sender, e);
         }
         internal void RaiseOnMouseUpEvent(object sender, IChartEvents_MouseUpEvent e)
         {
-            if ((object)onMouseUpEvent != null)
+            if (onMouseUpEvent != null)
                 onMouseUpEvent(sender, e);
         }
         internal void RaiseOnMouseMoveEvent(object sender, IChartEvents_MouseMoveEvent e)
         {
-            if ((object)onMouseMoveEvent != null)
+            if (onMouseMoveEvent != null)
                 onMouseMoveEvent(sender, e);
         }
         internal void RaiseOnMouseDownEvent(object sender, IChartEvents_MouseDownEvent e)
         {
-            if ((object)onMouseDownEvent != null)
+            if (onMouseDownEvent != null)
                 onMouseDownEvent(sender, e);
         }
         internal void RaiseOnBeforeKeyPress(object sender, IChartEvents_BeforeKeyPressEvent e)
         {
-            if ((object)onBeforeKeyPress != null)
+            if (onBeforeKeyPress != null)
                 onBeforeKeyPress(sender, e);
         }
         internal void RaiseOnBeforeKeyUp(object sender, IChartEvents_BeforeKeyUpEvent e)
         {
-            if ((object)onBeforeKeyUp != null)
+            if (onBeforeKeyUp != null)
                 onBeforeKeyUp(sender, e);
         }
         internal void RaiseOnBeforeKeyDown(object sender, IChartEvents_BeforeKeyDownEvent e)
         {
-            if ((object)onBeforeKeyDown != null)
+            if (onBeforeKeyDown != null)
                 onBeforeKeyDown(sender, e);
         }
         internal void RaiseOnKeyPressEvent(object sender, IChartEvents_KeyPressEvent e)
         {
-            if ((object)onKeyPressEvent != null)
+            if (onKeyPressEvent != null)
                 onKeyPressEvent(sender, e);
         }
         internal void RaiseOnKeyUpEvent(object sender, IChartEvents_KeyUpEvent e)
         {
-            if ((object)onKeyUpEvent != null)
+            if (onKeyUpEvent != null)
                 onKeyUpEvent(sender, e);
         }
         internal void RaiseOnKeyDownEvent(object sender, IChartEvents_KeyDownEvent e)
         {
-            if ((object)onKeyDownEvent != null)
+            if (onKeyDownEvent != null)
                 onKeyDownEvent(sender, e);
         }
         internal void RaiseOnClickEvent(object sender, System.EventArgs e)
         {
-            if ((object)onClickEvent != null)
+            if (onClickEvent != null)
                 onClickEvent(sender, e);
         }
         internal void RaiseOnDblClick(object sender, System.EventArgs e)
         {
-            if ((object)onDblClick != null)
+            if (onDblClick != null)
                 onDblClick(sender, e);
         }
         internal void RaiseOnDataSetChange(object sender, System.EventArgs e)
         {
-            if ((object)onDataSetChange != null)
+            if (onDataSetChange != null)
                 onDataSetChange(sender, e);
         }
 
@@ -1750,7 +1750,7 @@ namespace AxOWC10
             base.OnInPlaceActive();
             // A null cached value is not forwarded, so a control that never had a DataSource keeps
             // whatever source it already has.
-            if (!(axDataSource == null))
+            if (axDataSource != null)
                 ocx.DataSource = axDataSource;
         }
     }
