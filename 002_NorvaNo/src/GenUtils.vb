@@ -296,8 +296,8 @@ Public Module GenUtils
         ' A unit that is missing from the file, or whose category name is not listed above, ends
         ' here.
         MsgBox(Unit & " is undefined within xml document.", MsgBoxStyle.Exclamation)
-        ' Callers must test for -999; it is not one of the named categories.
-        Return -999
+        ' Callers must test for UNKNOWN (-999); it is not one of the unit categories.
+        Return LANTEROTimeSeries.UnitTypeEnum.UNKNOWN
     End Function
 
     ''' <summary>

@@ -428,7 +428,7 @@ Public Class LANTEROTimeSeries
                     Return Nothing
                 End Try
             End If
-            Return CType(m_Shape, ESRI.ArcGIS.Geometry.IGeometry)
+            Return m_Shape
         End Get
         Set(ByVal Value As ESRI.ArcGIS.Geometry.IGeometry)
             m_Shape = Value
@@ -693,7 +693,7 @@ Public Class LANTEROTimeSeries
                             ' looked up in the unsorted array to find its value. With duplicate
                             ' timestamps, IndexOf returns the first match, so every duplicate
                             ' contributes that first value.
-                            Values.Add(dTSValues(Array.IndexOf(dTSDateTimes, CType(dTSDateTimesSorted(i), Object))))
+                            Values.Add(dTSValues(Array.IndexOf(dTSDateTimes, dTSDateTimesSorted(i))))
                             checkBool = True
                         Else
 
@@ -772,11 +772,11 @@ Public Class LANTEROTimeSeries
                         ' After the sort the last element is the maximum and the first is the
                         ' minimum.
                         Array.Sort(objectSubValues)
-                        NewTSValues(CInt(z)) = CType(objectSubValues(objectSubValues.GetLength(0) - 1), Double)
+                        NewTSValues(CInt(z)) = objectSubValues(objectSubValues.GetLength(0) - 1)
 
                     Case DataTypeEnum.Minimum
                         Array.Sort(objectSubValues)
-                        NewTSValues(CInt(z)) = CType(objectSubValues(0), Double)
+                        NewTSValues(CInt(z)) = objectSubValues(0)
 
                     Case DataTypeEnum.Incremental
                         ' The increments of a bin add up: 2, 4 and 9 give 15.
