@@ -83,10 +83,10 @@ Public NotInheritable Class OpenDockWinCmd2
                 m_pDockWin = m_pDockWinMgr.GetDockableWindow(uid)
 
             Else
-                MsgBox("Error when creating dockable window: Dockable window only works in ArcMap", 16)
+                MsgBox("Error when creating dockable window: Dockable window only works in ArcMap", MsgBoxStyle.Critical)
             End If
         Catch ex As Exception
-            MsgBox("Error when creating dockable window: " & Err.Description, 16)
+            MsgBox("Error when creating dockable window: " & Err.Description, MsgBoxStyle.Critical)
         End Try
     End Sub
 
@@ -113,7 +113,7 @@ Public NotInheritable Class OpenDockWinCmd2
             m_pDockWin.Show(Not m_pDockWin.IsVisible())
 
         Catch ex As Exception
-            MsgBox("Error when showing dockable window: " & Err.Description, 16)
+            MsgBox("Error when showing dockable window: " & Err.Description, MsgBoxStyle.Critical)
         End Try
     End Sub
 

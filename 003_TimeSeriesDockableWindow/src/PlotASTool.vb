@@ -199,9 +199,6 @@ Public NotInheritable Class PlotASTool
                 ' the time series lookup.
                 id = pRow.Value(pRow.Fields.FindField("HydroID"))
 
-                Dim TSTypeID As Object
-                TSTypeID = m_TSTypeID
-
                 Dim pDataset As ESRI.ArcGIS.Geodatabase.IDataset
                 ' The series is read from the workspace of the clicked layer, not from the layer
                 ' that set the global paths.
@@ -218,7 +215,7 @@ Public NotInheritable Class PlotASTool
                     g_sTSTypeTablePath = SetTSTables.TSTypePath.Text
                 End If
 
-                Dim myTimeSeries As NorvaNo.LANTEROTimeSeries = New NorvaNo.LANTEROTimeSeries(id, TSTypeID, sWorkspacePath, g_sTimeSeriesTablePath, g_sTSTypeTablePath, m_StartDate, _
+                Dim myTimeSeries As NorvaNo.LANTEROTimeSeries = New NorvaNo.LANTEROTimeSeries(id, m_TSTypeID, sWorkspacePath, g_sTimeSeriesTablePath, g_sTSTypeTablePath, m_StartDate, _
                                                                 m_EndDate)
 
                 ' A series with no rows is reported, and nothing is added to the chart.

@@ -378,7 +378,7 @@ Public NotInheritable Class PlotFluxesTool
                     myOP = Nothing
                     For i = 1 To pRelatedFlowrateCollection.Count
                         pTS = pRelatedFlowrateCollection.Item(i)
-                        If pTS.TSUnitType = 13 Then 'flows
+                        If pTS.TSUnitType = LANTEROTimeSeries.UnitTypeEnum.VolumeFlowrate Then 'flows
                             If myOP Is Nothing Then
                                 myOP = New LANTEROTimeSeriesOp(pTS)
                             End If
@@ -434,7 +434,7 @@ Public NotInheritable Class PlotFluxesTool
                         pTS = pRelatedFluxCollection.Item(i)
                         ' Unit types not listed are skipped without a message.
                         Select Case pTS.TSUnitType
-                            Case 14, 11, 19 'fluxes
+                            Case LANTEROTimeSeries.UnitTypeEnum.VolumeAreaFlux, LANTEROTimeSeries.UnitTypeEnum.MassAreaFlux, LANTEROTimeSeries.UnitTypeEnum.EnergyAreaFlux 'fluxes
                                 If myOP Is Nothing Then
                                     myOP = New LANTEROTimeSeriesOp(pTS)
                                 End If
@@ -817,7 +817,7 @@ Public NotInheritable Class PlotFluxesTool
             iTSUnitType = GenUtils.GetTSUnitTypeFromTSTypeID(CLng(pv(1)), strGeodatabase, "TSType")
 
             Select Case iTSUnitType
-                Case 14, 19, 11 ' fluxes
+                Case LANTEROTimeSeries.UnitTypeEnum.VolumeAreaFlux, LANTEROTimeSeries.UnitTypeEnum.EnergyAreaFlux, LANTEROTimeSeries.UnitTypeEnum.MassAreaFlux ' fluxes
                     oTS = New LANTEROTimeSeries(CLng(pv(0)), pv(1), strGeodatabase, "TimeSeries", _
                        "TSType", #1/1/1600#, #1/1/3000#)
 
@@ -873,7 +873,7 @@ Public NotInheritable Class PlotFluxesTool
             iTSUnitType = GenUtils.GetTSUnitTypeFromTSTypeID(CLng(pv(1)), strGeodatabase, "TSType")
 
             Select Case iTSUnitType
-                Case 13 'flow
+                Case LANTEROTimeSeries.UnitTypeEnum.VolumeFlowrate 'flow
                     oTS = New LANTEROTimeSeries(CLng(pv(0)), pv(1), strGeodatabase, "TimeSeries", _
                        "TSType", #1/1/1600#, #1/1/3000#)
 
@@ -953,7 +953,7 @@ Public NotInheritable Class PlotFluxesTool
                     'for polygon geometries
                     Select Case oTS.Shape.Dimension
                         Case esriGeometryDimension.esriGeometry0Dimension
-                            If Not oTS.TSUnitType = 13 And Not oTS.TSUnitType = 10 And Not oTS.TSUnitType = 18 Then
+                            If Not oTS.TSUnitType = LANTEROTimeSeries.UnitTypeEnum.VolumeFlowrate And Not oTS.TSUnitType = LANTEROTimeSeries.UnitTypeEnum.MassFlowrate And Not oTS.TSUnitType = LANTEROTimeSeries.UnitTypeEnum.Power Then
                                 MsgBox("A Point TS must have flowrate units (VolumeID = " & CStr(lFeatureID) & ", SourceSinkID = " & CStr(oTS.FeatureID) & ")")
                                 Exit Function
                             End If
@@ -968,7 +968,7 @@ Public NotInheritable Class PlotFluxesTool
                             Catch
                                 Err.Raise(1, , "Error occured when attempting to intersect features " & CStr(lFeatureID) & " and " & CStr(oSourceSinkID))
                             End Try
-                            If Not oTS.TSUnitType = 14 And Not oTS.TSUnitType = 11 And Not oTS.TSUnitType = 19 Then
+                            If Not oTS.TSUnitType = LANTEROTimeSeries.UnitTypeEnum.VolumeAreaFlux And Not oTS.TSUnitType = LANTEROTimeSeries.UnitTypeEnum.MassAreaFlux And Not oTS.TSUnitType = LANTEROTimeSeries.UnitTypeEnum.EnergyAreaFlux Then
                                 MsgBox("An area ts must have flux units")
                                 Exit Function
                             End If

@@ -78,7 +78,7 @@ Public NotInheritable Class PlotRSTool
         End Try
 
         ' For example, the fallback text gives the name "Fluxes_Plot RS".
-        MyBase.m_name = (MyBase.m_category & ("_" & MyBase.m_caption))
+        MyBase.m_name = MyBase.m_category & "_" & MyBase.m_caption
 
         MyBase.m_toolTip = MyBase.m_caption
 
@@ -184,7 +184,7 @@ Public NotInheritable Class PlotRSTool
 #End Region
 
     Private Sub AddTSToChart(ByVal ts As NorvaNo.LANTEROTimeSeries, ByVal chart As Object)
-        chart.Type = CType(25, OWC10.ChartChartTypeEnum)
+        chart.Type = OWC10.ChartChartTypeEnum.chChartTypeScatterLine
 
         Dim ValArray() As Object
         Dim DateArray() As Object
@@ -195,8 +195,8 @@ Public NotInheritable Class PlotRSTool
         ' catches.
         ReDim ValArray(ts.TSValues.GetUpperBound(0))
         ReDim DateArray(ts.TSDateTimes.GetUpperBound(0))
-        Array.Copy(ts.TSValues, CType(ValArray, Array), (ts.TSValues.GetLength(0)))
-        Array.Copy(ts.TSDateTimes, CType(DateArray, Array), (ts.TSDateTimes.GetLength(0)))
+        Array.Copy(ts.TSValues, ValArray, ts.TSValues.GetLength(0))
+        Array.Copy(ts.TSDateTimes, DateArray, ts.TSDateTimes.GetLength(0))
 
         ' This returns before any series is added, but the chart type set above stays changed.
         If ValArray.GetLength(0) = 0 Or DateArray.GetLength(0) = 0 Then
@@ -208,8 +208,8 @@ Public NotInheritable Class PlotRSTool
         chartSeries = chart.SeriesCollection.Add
         ' Values and dates are passed as literal arrays, so the chart holds them rather than a
         ' link to a data source.
-        chartSeries.SetData(CType(3, OWC10.ChartDimensionsEnum), OWC10.ChartSpecialDataSourcesEnum.chDataLiteral, ValArray)
-        chartSeries.SetData(CType(4, OWC10.ChartDimensionsEnum), OWC10.ChartSpecialDataSourcesEnum.chDataLiteral, DateArray)
+        chartSeries.SetData(OWC10.ChartDimensionsEnum.chDimYValues, OWC10.ChartSpecialDataSourcesEnum.chDataLiteral, ValArray)
+        chartSeries.SetData(OWC10.ChartDimensionsEnum.chDimXValues, OWC10.ChartSpecialDataSourcesEnum.chDataLiteral, DateArray)
         If ts.Origin = 1 Then
             chartSeries.Caption = ts.GeneratedDescription & " " & ts.Variable & "(" & ts.HydroCode & ")"
         Else
@@ -218,7 +218,7 @@ Public NotInheritable Class PlotRSTool
         chartSeries = Nothing
         With chart
             .HasLegend = True
-            .Legend.Position = CType(2, OWC10.ChartLegendPositionEnum)
+            .Legend.Position = OWC10.ChartLegendPositionEnum.chLegendPositionBottom
             .PlotArea.Interior.Color = "White"
             .Axes(1).NumberFormat = "MM/dd/yyyy"
             .Axes(1).HasMajorGridlines = False

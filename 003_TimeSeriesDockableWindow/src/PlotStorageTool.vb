@@ -199,7 +199,7 @@ Public NotInheritable Class PlotStorageTool
 
 
                 If TestTS Is Nothing Then
-                    MsgBox("ts doesn't exist", 0, Nothing)
+                    MsgBox("ts doesn't exist", MsgBoxStyle.OkOnly, Nothing)
                 End If
 
                 Dim iCounter As Integer
@@ -232,7 +232,7 @@ Public NotInheritable Class PlotStorageTool
 
         Catch
             ' Err.Description holds the message of the exception caught here.
-            MsgBox(Err.Description, 0, Nothing)
+            MsgBox(Err.Description, MsgBoxStyle.OkOnly, Nothing)
         End Try
 
     End Sub
@@ -260,7 +260,7 @@ Public NotInheritable Class PlotStorageTool
     Private Sub AddTSToChart(ByVal ts As NorvaNo.LANTEROTimeSeries, ByVal chart As Object)
 
         'Chart type (line graph)
-        chart.Type = 25
+        chart.Type = OWC10.ChartChartTypeEnum.chChartTypeScatterLine
 
         Dim dblTSData() As Object
         Dim dtTSDateTimes() As Object
@@ -273,12 +273,12 @@ Public NotInheritable Class PlotStorageTool
         System.Array.Copy(ts.TSDateTimes, dtTSDateTimes, ts.TSDateTimes.GetLength(0))
 
         If dblTSData.GetLength(0) = 0 Or dtTSDateTimes.GetLength(0) = 0 Then
-            MsgBox("Feature has no time series records", 0 + 64, "")
+            MsgBox("Feature has no time series records", MsgBoxStyle.Information, "")
         Else
             Dim line1
             line1 = chart.SeriesCollection.Add
-            line1.SetData(3, -1, dblTSData)
-            line1.SetData(4, -1, dtTSDateTimes)
+            line1.SetData(OWC10.ChartDimensionsEnum.chDimYValues, OWC10.ChartSpecialDataSourcesEnum.chDataLiteral, dblTSData)
+            line1.SetData(OWC10.ChartDimensionsEnum.chDimXValues, OWC10.ChartSpecialDataSourcesEnum.chDataLiteral, dtTSDateTimes)
             ' Series read from the geodatabase have Origin 1 and get the longer caption.
             If ts.Origin = 1 Then
                 line1.Caption = ts.GeneratedDescription & " " & ts.Variable & "(" & ts.HydroCode & ")"
@@ -289,7 +289,7 @@ Public NotInheritable Class PlotStorageTool
 
             With chart
                 .HasLegend = True
-                .Legend.Position = 2
+                .Legend.Position = OWC10.ChartLegendPositionEnum.chLegendPositionBottom
                 .PlotArea.Interior.Color = "White"
                 .Axes(1).NumberFormat = "MM/dd/yyyy"
                 .Axes(1).HasTitle = True
@@ -303,7 +303,7 @@ Public NotInheritable Class PlotStorageTool
                 .Axes(1).Scaling.Maximum = ts.GetTSDateTimeMax.ToOADate
                 .Axes(0).HasTitle = True
                 .Axes(0).Title.Caption = ts.Variable & " (" & ts.Units & ")"
-                .Axes(0).Scaling.Type = 0
+                .Axes(0).Scaling.Type = OWC10.ChartScaleTypeEnum.chScaleTypeLinear
             End With
 
         End If

@@ -1,7 +1,5 @@
 // Stands in for the chart enumerations of the Office Web Components 10 library: the members the
-// wrappers and the time-series code name. Where the code passes a bare number (chart type 25,
-// dimensions 3 and 4, legend position 2, scale type 0, data source -1), the member it means
-// carries that number.
+// wrappers and the time-series code name.
 namespace OWC10
 {
 	public enum ChartChartTypeEnum
