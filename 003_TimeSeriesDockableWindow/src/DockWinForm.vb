@@ -893,14 +893,14 @@ Public Class DockWinForm
                 ' The drag may only be dropped on a chart other than the one it started from.
                 If pChart.Index <> m_ChartIndex Then
                     Dim sChartVertAixsCaption As String = pChart.Axes.Item(OWC10.ChartAxisPositionEnum.chAxisPositionLeft).Title.Caption
-                    Dim pUnitFrom As NorvaNo.LANTEROTimeSeries.UnitTypeEnum = NorvaNo.GenUtils.GetUnitType(sChartVertAixsCaption)
-                    Dim pUnitTo As NorvaNo.LANTEROTimeSeries.UnitTypeEnum = m_TS.TSUnitType
+                    Dim pUnitTo As NorvaNo.LANTEROTimeSeries.UnitTypeEnum = NorvaNo.GenUtils.GetUnitType(sChartVertAixsCaption)
+                    Dim pUnitFrom As NorvaNo.LANTEROTimeSeries.UnitTypeEnum = m_TS.TSUnitType
 
-                    Select Case pUnitFrom
+                    Select Case pUnitTo
                         Case NorvaNo.LANTEROTimeSeries.UnitTypeEnum.ACRE_FEET
-                            If pUnitTo = NorvaNo.LANTEROTimeSeries.UnitTypeEnum.ACRE_FEET Then Cursor.Current = Cursors.UpArrow
-                            If pUnitTo = NorvaNo.LANTEROTimeSeries.UnitTypeEnum.METERS Then Cursor.Current = Cursors.UpArrow
-                            If pUnitTo = NorvaNo.LANTEROTimeSeries.UnitTypeEnum.M3_S Then Cursor.Current = Cursors.UpArrow
+                            If pUnitFrom = NorvaNo.LANTEROTimeSeries.UnitTypeEnum.ACRE_FEET Then Cursor.Current = Cursors.UpArrow
+                            If pUnitFrom = NorvaNo.LANTEROTimeSeries.UnitTypeEnum.METERS Then Cursor.Current = Cursors.UpArrow
+                            If pUnitFrom = NorvaNo.LANTEROTimeSeries.UnitTypeEnum.M3_S Then Cursor.Current = Cursors.UpArrow
                     End Select
                     ' Any other chart is accepted here. Whether the units convert is only found
                     ' out on drop, through ChangeUnits.

@@ -223,28 +223,28 @@ Public Module GenUtils
         Dim ospace As OWC10.ChChartSpace
         Dim lHydroID As Long
         Dim feat As IFeature
-        Dim sVariable As String
-        Dim sOther As String
+        Dim sCaption As String
+        Dim sVariableName As String
         Dim sSpatialID As String
         Dim sSpatialIDValue As String
         Dim sGeodatabasePath As String
 
-        Dim sHydroscore As String
+        Dim sSpatialIDField As String
         Dim sHydroID As String
 
 
         ochart = oSeries.Parent
         ospace = ochart.Parent
-        sVariable = oSeries.Caption
+        sCaption = oSeries.Caption
         ' The caption is read as "<Variable> (<Field>: <Value>)<path>". For "Flow (FeatureID:
-        ' 42)", sOther is "Flow" (the -1 drops the space before "("), sSpatialID is "FeatureID:
-        ' 42", sHydroscore is "FeatureID" and sSpatialIDValue is "42" (the +2 skips ": "). A
-        ' caption without "(", ")" or ":" throws here, before the Try, so the exception reaches
-        ' the caller.
-        sOther = sVariable.Substring(0, sVariable.IndexOf("(") - 1)
-        sGeodatabasePath = sVariable.Substring(sVariable.IndexOf(")") + 1)
-        sSpatialID = oSeries.Caption.Substring(sVariable.IndexOf("(") + 1, sVariable.IndexOf(")") - sVariable.IndexOf("(") - 1)
-        sHydroscore = sSpatialID.Substring(0, sSpatialID.IndexOf(":"))
+        ' 42)", sVariableName is "Flow" (the -1 drops the space before "("), sSpatialID is
+        ' "FeatureID: 42", sSpatialIDField is "FeatureID" and sSpatialIDValue is "42" (the +2 skips
+        ' ": "). A caption without "(", ")" or ":" throws here, before the Try, so the exception
+        ' reaches the caller.
+        sVariableName = sCaption.Substring(0, sCaption.IndexOf("(") - 1)
+        sGeodatabasePath = sCaption.Substring(sCaption.IndexOf(")") + 1)
+        sSpatialID = oSeries.Caption.Substring(sCaption.IndexOf("(") + 1, sCaption.IndexOf(")") - sCaption.IndexOf("(") - 1)
+        sSpatialIDField = sSpatialID.Substring(0, sSpatialID.IndexOf(":"))
         sSpatialIDValue = sSpatialID.Substring(sSpatialID.IndexOf(":") + 2)
 
         Try
@@ -252,7 +252,7 @@ Public Module GenUtils
 
             ' Only "HydroCode" and "FeatureID" are recognised. Any other field name shows a
             ' message and returns Nothing.
-            If sHydroscore = "HydroCode" Then
+            If sSpatialIDField = "HydroCode" Then
                 feat = FindFeatureInMap(g_pMxDocument.FocusMap, sSpatialIDValue)
                 Dim pDataSet As IDataset = feat.Class
                 ' In both branches the path parsed from the caption is replaced by the workspace
@@ -260,7 +260,7 @@ Public Module GenUtils
                 ' LANTEROTimeSeries.
                 sGeodatabasePath = pDataSet.Workspace.PathName
                 lHydroID = feat.Value(feat.Fields.FindField("HydroID"))
-            ElseIf sHydroscore = "FeatureID" Then
+            ElseIf sSpatialIDField = "FeatureID" Then
                 feat = FindFeatureInMap(g_pMxDocument.FocusMap, CInt(sSpatialIDValue))
                 Dim pDataSet As IDataset = feat.Class
                 sGeodatabasePath = pDataSet.Workspace.PathName
@@ -287,15 +287,15 @@ Public Module GenUtils
             pTable = pFWorkspace.OpenTable("TSType")
 
             If pTable Is Nothing Then Exit Function
-            ' -1 means no TSType row has a Variable equal to sOther, and in that case no time
-            ' series is built.
+            ' -1 means no TSType row has a Variable equal to sVariableName, and in that case no
+            ' time series is built.
             lTSTypeID = -1
             pCursor = pTable.Search(Nothing, False)
             pRow = pCursor.NextRow
             ' Every TSType row is scanned and the first one whose Variable matches wins, so
             ' duplicate Variable names resolve to the earliest row returned.
             While Not pRow Is Nothing
-                If pRow.Value(pRow.Fields.FindField("Variable")) = sOther Then
+                If pRow.Value(pRow.Fields.FindField("Variable")) = sVariableName Then
                     lTSTypeID = pRow.Value(pRow.Fields.FindField("TSTypeID"))
                     Exit While
                 End If

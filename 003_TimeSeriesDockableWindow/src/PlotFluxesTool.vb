@@ -328,7 +328,7 @@ Public NotInheritable Class PlotFluxesTool
 
                 If PlotFlows Then
                     g_pApplication.StatusBar.Message(0) = "Plotting related flows ..."
-                    pRelatedFlowrateCollection = GetRelatedFlowrates_2(lVolumeID, oPath, "TimeSeries", "TSType", "CouplingTable", _
+                    pRelatedFlowrateCollection = GetRelatedFlowrates(lVolumeID, oPath, "TimeSeries", "TSType", "CouplingTable", _
                           #1/1/1600#, #1/1/9999#)
 
                     Dim oTS As NorvaNo.LANTEROTimeSeries
@@ -346,7 +346,7 @@ Public NotInheritable Class PlotFluxesTool
 
                 If PlotFluxes Then
                     g_pApplication.StatusBar.Message(0) = "Plotting related fluxes ..."
-                    pRelatedFluxCollection = GetRelatedFluxes_2(lVolumeID, oPath, "TimeSeries", "TSType", "CouplingTable", _
+                    pRelatedFluxCollection = GetRelatedFluxes(lVolumeID, oPath, "TimeSeries", "TSType", "CouplingTable", _
                           #1/1/1600#, #1/1/9999#)
                     Dim oTS As NorvaNo.LANTEROTimeSeries
                     For i = 1 To pRelatedFluxCollection.Count
@@ -362,7 +362,7 @@ Public NotInheritable Class PlotFluxesTool
                 If PlotNetInFlow Then
                     g_pApplication.StatusBar.Message(0) = "Plotting net inflow ..."
                     If pRelatedFlowrateCollection Is Nothing Then
-                        pRelatedFlowrateCollection = GetRelatedFlowrates_2(lVolumeID, oPath, "TimeSeries", "TSType", "CouplingTable", _
+                        pRelatedFlowrateCollection = GetRelatedFlowrates(lVolumeID, oPath, "TimeSeries", "TSType", "CouplingTable", _
                              #1/1/1600#, #1/1/9999#)
                     End If
 
@@ -416,7 +416,7 @@ Public NotInheritable Class PlotFluxesTool
                 If PlotNetInFlux Then
                     g_pApplication.StatusBar.Message(0) = "Plotting net influx ..."
                     If pRelatedFluxCollection Is Nothing Then
-                        pRelatedFluxCollection = GetRelatedFluxes_2(lVolumeID, oPath, "TimeSeries", "TSType", "CouplingTable", _
+                        pRelatedFluxCollection = GetRelatedFluxes(lVolumeID, oPath, "TimeSeries", "TSType", "CouplingTable", _
                               #1/1/1600#, #1/1/9999#)
                     End If
 
@@ -466,9 +466,9 @@ Public NotInheritable Class PlotFluxesTool
                     'plot sum of all fluxes and flowrate time series from volumeid
                     g_pApplication.StatusBar.Message(0) = "Plotting total net flow ..."
                     ' A list fetched earlier is reused here; only a missing one is queried.
-                    If pRelatedFlowrateCollection Is Nothing Then pRelatedFlowrateCollection = GetRelatedFlowrates_2(lVolumeID, oPath, "TimeSeries", "TSType", "CouplingTable", _
+                    If pRelatedFlowrateCollection Is Nothing Then pRelatedFlowrateCollection = GetRelatedFlowrates(lVolumeID, oPath, "TimeSeries", "TSType", "CouplingTable", _
                             #1/1/1600#, #1/1/9999#)
-                    If pRelatedFluxCollection Is Nothing Then pRelatedFluxCollection = GetRelatedFluxes_2(lVolumeID, oPath, "TimeSeries", "TSType", "CouplingTable", _
+                    If pRelatedFluxCollection Is Nothing Then pRelatedFluxCollection = GetRelatedFluxes(lVolumeID, oPath, "TimeSeries", "TSType", "CouplingTable", _
                        #1/1/1600#, #1/1/9999#)
                     If pRelatedFluxCollection.Count > 0 Then
                         For i = 1 To pRelatedFluxCollection.Count
@@ -792,7 +792,7 @@ Public NotInheritable Class PlotFluxesTool
     ''' its shape to the control-volume polygon. The control-volume shape comes from GetShape, which
     ''' searches the whole geodatabase.
     ''' </summary>
-    Private Function GetRelatedFluxes_2(ByVal lFeatureID As Long, ByVal strGeodatabase As String, _
+    Private Function GetRelatedFluxes(ByVal lFeatureID As Long, ByVal strGeodatabase As String, _
          Optional ByVal strTSTable As String = "TimeSeries", _
          Optional ByVal strTSTypeTable As String = "TSType", _
          Optional ByVal strCouplingTable As String = "CouplingTable", _
@@ -839,15 +839,15 @@ Public NotInheritable Class PlotFluxesTool
             End Select
         Next
 
-        GetRelatedFluxes_2 = oTSCollection
+        GetRelatedFluxes = oTSCollection
 
     End Function
 
     ''' <summary>
-    ''' Same as GetRelatedFluxes_2 but for the flow unit code, clipped to 0-dimensional (point)
+    ''' Same as GetRelatedFluxes but for the flow unit code, clipped to 0-dimensional (point)
     ''' geometry.
     ''' </summary>
-    Private Function GetRelatedFlowrates_2(ByVal lFeatureID As Long, ByVal strGeodatabase As String, _
+    Private Function GetRelatedFlowrates(ByVal lFeatureID As Long, ByVal strGeodatabase As String, _
         Optional ByVal strTSTable As String = "TimeSeries", _
         Optional ByVal strTSTypeTable As String = "TSType", _
         Optional ByVal strCouplingTable As String = "CouplingTable", _
@@ -898,7 +898,7 @@ Public NotInheritable Class PlotFluxesTool
 
         Next
 
-        GetRelatedFlowrates_2 = oTSCollection
+        GetRelatedFlowrates = oTSCollection
 
     End Function
 
