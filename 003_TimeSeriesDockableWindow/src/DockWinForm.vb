@@ -35,7 +35,7 @@ Public Class DockWinForm
     ''' Time series objects shown in this window. Each is found by comparing its UID string with a
     ''' chart series Name, so a series Name must equal the UID of the object that drew it.
     ''' </summary>
-    Dim m_ColTSOnChart As Collection ' Collection of LANTEROTimeSeries
+    Dim m_ColTSOnChart As New Collection ' Collection of LANTEROTimeSeries
     Dim m_TS As NorvaNo.LANTEROTimeSeries
     ''' <summary>
     ''' Index of the chart a drag started from. It is used to refuse a drop on the same chart.
@@ -596,8 +596,7 @@ Public Class DockWinForm
     End Function
 
     ''' <summary>
-    ''' m_ColTSOnChart stays Nothing until the first AddTSToChartCollection call, so this must not
-    ''' run before one. Returns Nothing when no UID matches.
+    ''' Returns Nothing when no UID matches.
     ''' </summary>
     Public Function GetTSFromChartCollection(ByVal TSUID As String) As NorvaNo.LANTEROTimeSeries
         Dim pTS As NorvaNo.LANTEROTimeSeries

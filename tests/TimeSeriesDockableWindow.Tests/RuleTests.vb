@@ -95,6 +95,19 @@ Public Class RuleTests
     End Sub
 
     <Fact>
+    Public Sub PlotFluxesTool_ClearCharts_AfterOnlyAStorageChart_PlotsTheFluxes()
+        Using ext As Extension = Open(), d As New Dialogs
+            ext.Click(ext.Create(Of PlotStorageTool)(), 500, 500)
+
+            ext.Click(JobTests.PlotFluxesTool(ext, d, "chkPlotFluxes"), 500, 500)
+
+            Assert.Equal(New String() {"Clear charts?"}, d.Messages.ToArray())
+            Assert.Equal(1, ext.Chart.Charts.Count)
+            Assert.Equal("m/s", ext.Chart.Charts(0).Axes(OWC10.ChartAxisPositionEnum.chAxisPositionLeft).Title.Caption)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub PlotFluxesToolSetup_ShowsTheToolsChoices_CancelKeepsThem()
         Using ext As Extension = Open(), d As New Dialogs
             Dim tool As PlotFluxesTool = JobTests.PlotFluxesTool(ext, d, "chkPlotFluxes", "chkPlotNetTotalInFlow")
